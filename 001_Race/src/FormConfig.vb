@@ -1,0 +1,116 @@
+Imports System.Data.SQLite
+Imports System.IO
+Imports System.IO.Ports
+Public Class FormConfig
+    Public Connection As SQLiteConnection
+    Public Sub New()
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+        Dim aucomports As [String]() = SerialPort.GetPortNames()
+        ' The port list is read only once, so ports attached later do not appear.
+        ComboBoxComPort.Items.AddRange(aucomports)
+
+    End Sub
+
+    ''' <summary>
+    ''' get com port selected by user and return port name.
+    ''' </summary>
+    ''' <returns>Com port name</returns>
+    ''' <remarks></remarks>
+    Public Function GetComportName() As String
+        If My.Settings.comPortID < ComboBoxComPort.Items.Count Then
+            ComboBoxComPort.SelectedIndex = My.Settings.comPortID
+        ElseIf ComboBoxComPort.Items.Count > 0 Then
+            ComboBoxComPort.SelectedIndex = 0
+        End If
+        Return ComboBoxComPort.Text
+    End Function
+
+    ''' <summary>
+    ''' save settings to config file
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub ButtonOK_Click(sender As System.Object, e As System.EventArgs) Handles ButtonOK.Click
+
+        If TextBoxTrackName.Text = "" Then
+            MsgBox(My.Resources.ConfigString1, vbInformation, "Config")
+            TextBoxTrackName.Focus()
+
+            Exit Sub
+        End If
+
+        SaveMysettings()
+        MsgBox(My.Resources.ConfigString2, vbInformation, "Config")
+        Me.Close()
+    End Sub
+
+
+    ''' <summary>
+    ''' save all setting in config file
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Sub SaveMysettings()
+        Try
+            ' Saving data in the application settings 
+            My.Settings.trackName = TextBoxTrackName.Text
+            ' CInt rounds half to even, so "12.5" becomes 12. Text that isn't a number throws
+            ' before Save runs.
+            My.Settings.lapMin = CInt(CDbl(TextBoxMinLap.Text))
+            My.Settings.lapMax = CInt(CDbl(TextBoxMaxLap.Text))
+            My.Settings.timeReadLang = ComboBoxTimeReadLanguage.SelectedIndex
+            My.Settings.soundStartOfRace = ComboBoxSoundRaceStart.SelectedIndex
+            My.Settings.comPortID = ComboBoxComPort.SelectedIndex
+            My.Settings.shutdownPasswd = CheckBoxApplicationShutdown.Checked
+            My.Settings.startCallGap = NumericUpDownStartCallGap.Value
+
+            ' save all modification
+            My.Settings.Save()
+        Catch ex As Exception
+            MsgBox(My.Resources.ConfigString3, vbInformation, "Config")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' close form without saving.
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub ButtonCancel_Click(sender As System.Object, e As System.EventArgs) Handles ButtonCancel.Click
+
+        Me.Close()
+
+    End Sub
+
+    ''' <summary>
+    ''' Activated fires every time the dialog regains focus, so switching away and back reloads the
+    ''' saved settings over any edits not yet saved.
+    ''' </summary>
+    Private Sub FormConfig_Activated(sender As Object, e As EventArgs) Handles MyBase.Activated
+
+        'retrieve all settings
+        TextBoxTrackName.Text = My.Settings.trackName
+        TextBoxMinLap.Text = My.Settings.lapMin.ToString
+        TextBoxMaxLap.Text = My.Settings.lapMax.ToString
+        ComboBoxTimeReadLanguage.SelectedIndex = My.Settings.timeReadLang
+        ComboBoxSoundRaceStart.SelectedIndex = My.Settings.soundStartOfRace
+
+        ' A saved port index can exceed a shorter current port list, so it falls back to the first
+        ' port. With no ports, the selection is left unchanged.
+        If My.Settings.comPortID < ComboBoxComPort.Items.Count Then
+            ComboBoxComPort.SelectedIndex = My.Settings.comPortID
+        ElseIf ComboBoxComPort.Items.Count > 0 Then
+            ComboBoxComPort.SelectedIndex = 0
+        End If
+        CheckBoxApplicationShutdown.Checked = My.Settings.shutdownPasswd
+        ' Value must lie in the designer range of 1.0 to 3.0 in steps of 0.1 (for example, the
+        ' scale-1 decimal 14 is 1.4), or this line throws.
+        NumericUpDownStartCallGap.Value = My.Settings.startCallGap
+
+    End Sub
+End Class
