@@ -10,12 +10,14 @@ Public Class CDecoder
         amRace = 1
     End Enum
     Enum RaceStatusType
+        none = -1
         rsStop = 0
         rsStart = 1
         rsFinish = 2
         rsCheck = 3
     End Enum
     Enum RaceModeType
+        none = -1
         Practice = 0
         Endurance = 1
         LAP = 2

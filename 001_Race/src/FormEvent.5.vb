@@ -4,6 +4,11 @@ Partial Public Class FormEvent
     Inherits System.Windows.Forms.Form
 
 #Region "定数定義"
+    Private Enum CHeatType
+        HeatTypeCP = CDecoder.RoundCdType.rcCP
+        HeatTypeQF = CDecoder.RoundCdType.rcQF
+        HeatTypeFinal = CDecoder.RoundCdType.rcFinal
+    End Enum
 
 #End Region
 
@@ -32,7 +37,7 @@ Partial Public Class FormEvent
         ' points from round 1 are used. These three calls run before the loop because the loop
         ' reads DataTableResultTotalPoint afterwards.
         FormMain.mResult.PointDeleteResult(eid, pClassId, pTarget - pSrcOffset)
-        FormMain.mResult.PointSummaryResult(eid, pClassId, pTarget - pSrcOffset, CDecoder.PointType.ptSum, pERound)
+        FormMain.mResult.PointSummaryResult(eid, pClassId, pTarget - pSrcOffset, Choose(pTarget - pSrcOffset + 1, FormMain.mEvent.CPRaceCount, FormMain.mEvent.QFRaceCount, FormMain.mEvent.FinalRaceCount), pERound)
         FormMain.mResult.SelectResultPoint(eid, pClassId, pTarget - pSrcOffset, pERound)
 
         Dim col As String = ""

@@ -3,6 +3,11 @@ Imports System.Data.SQLite
 Partial Public Class FormMain
     Inherits System.Windows.Forms.Form
 
+    Public Enum AppModeType
+        Practice = CDecoder.AppModeType.amPractice
+        Race = CDecoder.AppModeType.amRace
+    End Enum
+
     ''' <summary>
     ''' Shared initializers run in declaration order. con reads mDecoder and mLicense reads con, so
     ''' moving these lines would pass Nothing into the next constructor.

@@ -1,0 +1,30 @@
+Imports System.Data.SQLite
+
+Public Class DatabaseTests
+
+    <Fact>
+    Public Sub RaceDatabaseIsCreatedEncryptedAndReopens()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "race-db-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Dim old As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = dir
+        Try
+            Dim db As New CDatabase(FormMain.AppModeType.Race)
+            db.OpenDB()
+            db.CloseDB()
+            Dim head As Byte() = File.ReadAllBytes(Path.Combine(dir, "race2.db")).Take(15).ToArray()
+            Assert.NotEqual("SQLite format 3", System.Text.Encoding.ASCII.GetString(head))
+
+            Dim again As New CDatabase(FormMain.AppModeType.Race)
+            again.OpenDB()
+            Using cmd As SQLiteCommand = again.Connection.CreateCommand()
+                cmd.CommandText = "select count(*) from sqlite_master where name = 'm_entry'"
+                Assert.Equal(1L, CLng(cmd.ExecuteScalar()))
+            End Using
+            again.CloseDB()
+        Finally
+            Environment.CurrentDirectory = old
+        End Try
+    End Sub
+
+End Class

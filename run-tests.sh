@@ -1,0 +1,27 @@
+#!/usr/bin/env bash
+# Builds both programs and the stand-ins, then runs every test; the closing line is "N passed, N failed".
+set -u
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+if [ -z "${DISPLAY:-}" ]; then
+  Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  export DISPLAY=:99
+  sleep 1
+fi
+runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+status=0
+passed=0; failed=0
+for proj in 001_Race/tests/Race.Tests.vbproj; do
+  dotnet build "$proj" -nologo -v q || { echo "build failed: $proj"; exit 1; }
+  dll="$(dirname "$proj")/bin/Debug/net48/$(basename "${proj%.*}").dll"
+  out=$(mono "$runner" "$dll" -noshadow 2>&1); rc=$?
+  echo "$out"
+  [ $rc -eq 0 ] || status=1
+  line=$(echo "$out" | grep -E 'Total: [0-9]+' | tail -1)
+  total=$(echo "$line" | sed -E 's/.*Total: ([0-9]+).*/\1/')
+  bad=$(echo "$line" | sed -E 's/.*Errors: ([0-9]+), Failed: ([0-9]+).*/\1+\2/')
+  bad=$((bad)); passed=$((passed + ${total:-0} - bad)); failed=$((failed + bad))
+  [ -n "$line" ] || { failed=$((failed + 1)); status=1; }
+done
+echo "$passed passed, $failed failed"
+exit $status
