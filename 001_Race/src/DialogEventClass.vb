@@ -91,6 +91,7 @@ Public Class DialogEventClass
                     Case Else
                         ComboBoxQF2FinalResultOrder.SelectedIndex = -1
                 End Select
+                ComboBoxQf2FinalVPoint.SelectedIndex = .FinalPointNumber - 1
 
                 ComboBoxFinalRaceMode.SelectedIndex = .FinalRaceMode - 1
                 TextBoxFinalRaceTimeA.Text = .FinalRaceTimeA.ToString
@@ -207,7 +208,10 @@ Public Class DialogEventClass
                     .FinalGridOrder = CRaceClass.GridOrder.CBest3Lap
                 Case 2
                     .FinalGridOrder = CRaceClass.GridOrder.LapAndTime
+                Case 3
+                    .FinalGridOrder = CRaceClass.GridOrder.Point
             End Select
+            .FinalPointNumber = ComboBoxQf2FinalVPoint.SelectedIndex + 1
 
             .FinalRaceMode = ComboBoxFinalRaceMode.SelectedIndex + 1
             .FinalRaceTimeA = CInt(TextBoxFinalRaceTimeA.Text)

@@ -230,7 +230,7 @@ Partial Public Class FormEvent
                 Dim lHeatCount As Integer = Math.Ceiling(lTPCount / lHeatSize) 'ヒート数
                 'カウント更新
                 lCom = FormMain.con.CreateCommand
-                lCom.CommandText = "update m_class set cp_heat_count=" & lHeatCount.ToString & " where class_name=@class_name"
+                lCom.CommandText = "update m_class set cp_heat_count=" & lHeatCount.ToString & " where event_id = " & FormMain.mEvent.EventID.ToString & " and class_name=@class_name"
                 lCom.Parameters.AddWithValue("@class_name", lTable.Rows(i).Item("class_name").ToString)
                 lCom.ExecuteNonQuery()
                 lCom.Dispose()

@@ -120,6 +120,7 @@ Partial Public Class FormMain
 
             ' 07/02/2016
             TimerUpdateViewMain.Start()
+            TimerPostStatus.Start()
             mLogger.PostPGStatus("PG", "START")
         Else
             ' System ShutDown

@@ -493,7 +493,7 @@ Partial Public Class FormMain
                 .Columns("NPosB").Visible = False
                 .Columns("NPosA").Visible = False
                 .Columns("session_id").Visible = False
-                .Columns("h.event_id").Visible = False
+                .Columns("event_id").Visible = False
                 .Columns("lap_adjust").Visible = False
                 .Columns("time_adjust").Visible = False
                 .Columns("best_lap_at").Visible = False

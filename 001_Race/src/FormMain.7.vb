@@ -124,7 +124,7 @@ Partial Public Class FormMain
             If mResult.DataTableResult.Rows(i).Item("Name").ToString <> "" Then
                 name = mResult.DataTableResult.Rows(i).Item("Name").ToString
             Else
-                name = mResult.DataTableResult.Rows(i).Item("tp_no").ToString
+                name = mResult.DataTableResult.Rows(i).Item("TpNo").ToString
             End If
 
             e.Graphics.DrawString(name, printFont, Brushes.Black, leftMargin + 40, y + count * printFont.Height)
@@ -309,7 +309,7 @@ Partial Public Class FormMain
                 If .Rows(i).Item("Name").ToString <> "" Then
                     name = .Rows(i).Item("Name").ToString
                 Else
-                    name = .Rows(i).Item("tp_no").ToString
+                    name = .Rows(i).Item("TpNo").ToString
                 End If
 
                 e.Graphics.DrawString(name, printFont, Brushes.Black, leftMargin + 40, y + count * printFont.Height)

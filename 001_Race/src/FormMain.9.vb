@@ -337,7 +337,7 @@ Partial Public Class FormMain
         Select Case TabControlMain.SelectedIndex
             Case 0
                 UpdateViewMain()
-            Case 1
+            Case 3
                 UpdateDataGridViewLapCheckDriver()
                 UpdateDataGridViewLapCheckSession()
                 UpdateDataGridViewLapCheckLap()
