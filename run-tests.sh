@@ -8,13 +8,15 @@ if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
   sleep 1
 fi
-runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+runner=$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 status=0
 passed=0; failed=0
 for proj in 001_Race/tests/Race.Tests.vbproj; do
   dotnet build "$proj" -nologo -v q || { echo "build failed: $proj"; exit 1; }
-  dll="$(dirname "$proj")/bin/Debug/net48/$(basename "${proj%.*}").dll"
-  out=$(mono "$runner" "$dll" -noshadow 2>&1); rc=$?
+  dll="$PWD/$(dirname "$proj")/bin/Debug/net48/$(basename "${proj%.*}").dll"
+  # Each run gets a new working folder (the programs keep their files there) and a new home (Mono's registry)
+  work=$(mktemp -d)
+  out=$(cd "$work" && HOME="$work" mono "$runner" "$dll" -noshadow 2>&1); rc=$?
   echo "$out"
   [ $rc -eq 0 ] || status=1
   line=$(echo "$out" | grep -E 'Total: [0-9]+' | tail -1)

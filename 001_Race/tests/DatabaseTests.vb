@@ -1,5 +1,8 @@
 Imports System.Data.SQLite
 
+' Tests change the working directory, where the program keeps its files: one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class DatabaseTests
 
     <Fact>
