@@ -222,6 +222,8 @@ Public Class CDecoder
         _appMode = pMode
         mDB = New CDatabase(CInt(_appMode))
         mMailSender = New CMailSender(mDB)
+        ' Mono never raises SerialPort.DataReceived: there the pass-data timer, running while the port is open, drains the port first.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then AddHandler TimerPassDataProcess.Tick, Sub() SerialPortDecoder_DataReceived(SerialPortDecoder, Nothing)
         AddHandler TimerPassDataProcess.Tick, AddressOf PassDataProcess
         AddHandler TimerTimeDataProcess.Tick, AddressOf TimeDataProcess
         AddHandler TimerStatusDataProcess.Tick, AddressOf StatusDataProcess
