@@ -11,7 +11,7 @@ fi
 runner=$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 status=0
 passed=0; failed=0
-for proj in 001_Race/tests/Race.Tests.vbproj; do
+for proj in 001_Race/tests/Race.Tests.vbproj 002_TimingBoardHD/tests/TimingBoardHD.Tests.csproj; do
   dotnet build "$proj" -nologo -v q || { echo "build failed: $proj"; exit 1; }
   dll="$PWD/$(dirname "$proj")/bin/Debug/net48/$(basename "${proj%.*}").dll"
   # Each run gets a new working folder (the programs keep their files there) and a new home (Mono's registry)
