@@ -27,6 +27,16 @@ Namespace My
 #End If
 #End Region
 
+        ' Mono saves a setting that was never set as an empty value: there each is set to itself first.
+        Public Overrides Sub Save()
+            If Global.System.Type.GetType("Mono.Runtime") IsNot Nothing Then
+                For Each p As Global.System.Configuration.SettingsProperty In Me.Properties
+                    Me(p.Name) = Me(p.Name)
+                Next
+            End If
+            MyBase.Save()
+        End Sub
+
         Public Shared ReadOnly Property [Default]() As MySettings
             Get
 
