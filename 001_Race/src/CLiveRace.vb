@@ -37,7 +37,7 @@ Public Class CLiveRace
         End If
         heatNames = IO.Directory.GetDirectories(dataDir, "*", SearchOption.AllDirectories)
         For m = 0 To heatNames.Count - 1
-            Dim strTemp() As String = heatNames(m).Split("\"c)
+            Dim strTemp() As String = heatNames(m).Split("\"c, "/"c)
             heatName = strTemp(strTemp.Count - 1)
             resultFiles = IO.Directory.GetFiles(heatNames(m), "*", SearchOption.AllDirectories)
             For n = 0 To resultFiles.Count - 1
