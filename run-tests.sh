@@ -11,6 +11,8 @@ fi
 runner=$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 status=0
 passed=0; failed=0
+# The web stand-in, which the Race tests start
+dotnet build stubs/webserver/WebStandIn.vbproj -nologo -v q || { echo "build failed: stubs/webserver"; exit 1; }
 for proj in 001_Race/tests/Race.Tests.vbproj 002_TimingBoardHD/tests/TimingBoardHD.Tests.csproj; do
   dotnet build "$proj" -nologo -v q || { echo "build failed: $proj"; exit 1; }
   dll="$PWD/$(dirname "$proj")/bin/Debug/net48/$(basename "${proj%.*}").dll"
