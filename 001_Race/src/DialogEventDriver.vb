@@ -80,6 +80,8 @@ Public Class DialogEventDriver
 
         ' A new driver gets an editable number and the empty menu in place of "Edit Tp Num". An
         ' existing driver gets a read-only number and the edit menu.
+        ' Mono's TextBox shows its own Cut/Copy/Paste menu over a ContextMenuStrip until ContextMenu is set.
+        Me.TextBoxTpNo.ContextMenu = Nothing
         If NewFlg = True Then
             '新規の場合Tp入力可能コントロールにフォーカス変更
             Me.TextBoxTpNo.ReadOnly = False
