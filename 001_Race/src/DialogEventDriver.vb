@@ -156,7 +156,10 @@ Public Class DialogEventDriver
         Dim strConvText As String = StrConv(strTargetText, VbStrConv.Narrow Or VbStrConv.Uppercase)
 
         If Me.TextBoxTpNo.Text <> strConvText Then
+            ' Setting Text puts the caret at the start; it goes back where it was.
+            Dim caret As Integer = Me.TextBoxTpNo.SelectionStart
             Me.TextBoxTpNo.Text = strConvText
+            Me.TextBoxTpNo.SelectionStart = caret
         End If
     End Sub
 
