@@ -713,6 +713,8 @@ Partial Public Class FormEvent
 
             Case 2  ' エントリー一覧
 
+                Call UpdateDriverList()
+
             Case 3  ' CPラウンド
 
                 ' The heat list is reloaded each time its tab is shown, so edits made on other
