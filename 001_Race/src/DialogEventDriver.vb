@@ -80,6 +80,8 @@ Public Class DialogEventDriver
 
         ' A new driver gets an editable number and the empty menu in place of "Edit Tp Num". An
         ' existing driver gets a read-only number and the edit menu.
+        ' Mono's TextBox shows its own Cut/Copy/Paste menu over a ContextMenuStrip until ContextMenu is set.
+        Me.TextBoxTpNo.ContextMenu = Nothing
         If NewFlg = True Then
             '新規の場合Tp入力可能コントロールにフォーカス変更
             Me.TextBoxTpNo.ReadOnly = False
@@ -154,7 +156,10 @@ Public Class DialogEventDriver
         Dim strConvText As String = StrConv(strTargetText, VbStrConv.Narrow Or VbStrConv.Uppercase)
 
         If Me.TextBoxTpNo.Text <> strConvText Then
+            ' Setting Text puts the caret at the start; it goes back where it was.
+            Dim caret As Integer = Me.TextBoxTpNo.SelectionStart
             Me.TextBoxTpNo.Text = strConvText
+            Me.TextBoxTpNo.SelectionStart = caret
         End If
     End Sub
 
