@@ -16,9 +16,10 @@ dotnet build stubs/webserver/WebStandIn.vbproj -nologo -v q || { echo "build fai
 for proj in 001_Race/tests/Race.Tests.vbproj 002_TimingBoardHD/tests/TimingBoardHD.Tests.csproj; do
   dotnet build "$proj" -nologo -v q || { echo "build failed: $proj"; exit 1; }
   dll="$PWD/$(dirname "$proj")/bin/Debug/net48/$(basename "${proj%.*}").dll"
-  # Each run gets a new working folder (the programs keep their files there) and a new home (Mono's registry)
-  work=$(mktemp -d)
-  out=$(cd "$work" && HOME="$work" mono "$runner" "$dll" -noshadow 2>&1); rc=$?
+  # The runner works in the test assembly's folder, where the program keeps its databases: each run starts
+  # without them, and with a new home (Mono's registry and user settings)
+  rm -f "$(dirname "$dll")"/*.db "$(dirname "$dll")"/*.db-journal
+  out=$(HOME="$(mktemp -d)" mono "$runner" "$dll" -noshadow 2>&1); rc=$?
   echo "$out"
   [ $rc -eq 0 ] || status=1
   line=$(echo "$out" | grep -E 'Total: [0-9]+' | tail -1)

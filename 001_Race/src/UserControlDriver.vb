@@ -53,7 +53,7 @@ Public Class UserControlDriver
         End Get
         Set(value As Integer)
             _heat = value
-            Me.Location = New Point((_heat - 1) * SlotWidth + 2, (_carNo - 1) * SlotHeight + 2)
+            PlaceInSlot()
         End Set
     End Property
 
@@ -63,9 +63,13 @@ Public Class UserControlDriver
         End Get
         Set(value As Integer)
             _carNo = value
-            Me.Location = New Point((_heat - 1) * SlotWidth + 2, (_carNo - 1) * SlotHeight + 2)
+            PlaceInSlot()
         End Set
     End Property
+
+    Private Sub PlaceInSlot()
+        Me.Location = New Point((_heat - 1) * SlotWidth + 2, (_carNo - 1) * SlotHeight + 2)
+    End Sub
 
     Private Sub Card_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown, LabelName.MouseDown, LabelTPN.MouseDown
         CType(Me.FindForm(), FormHeatEdit).ClearBackColor()
