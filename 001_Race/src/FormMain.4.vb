@@ -459,9 +459,9 @@ Partial Public Class FormMain
                 .Columns("AveLap").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns("AveLap").DefaultCellStyle.Format = "##0.000"
 
-                ' DataGridView finds columns by name without regard to case, so "Flaps" and
-                ' "FLaps" reach the same column.
-                .Columns("Flaps").Width = 50
+                ' Mono's DataGridView finds columns by name with regard to case, so the name is
+                ' written as the SQL gives it.
+                .Columns("FLaps").Width = 50
                 .Columns("FLaps").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
                 .Columns("FRunTime").Width = 150
@@ -511,11 +511,11 @@ Partial Public Class FormMain
                     ' The projected columns show only for a started, staggered-start endurance
                     ' race of the lap-and-time type.
                     .Columns("AveLap").Visible = True
-                    .Columns("Flaps").Visible = True
+                    .Columns("FLaps").Visible = True
                     .Columns("FRunTime").Visible = True
                 Else
                     .Columns("AveLap").Visible = False
-                    .Columns("Flaps").Visible = False
+                    .Columns("FLaps").Visible = False
                     .Columns("FRunTime").Visible = False
 
                 End If
