@@ -193,7 +193,8 @@ Partial Public Class FormMain
 
             Gcnt = 0
             ' Rcnt1 counts rows with neither R nor G, so Gcnt + Rcnt1 equals the row count exactly
-            ' when no row has R without G. With rsStart and at least one row, that calls RaceEnd.
+            ' when no row has R without G. With rsStart or rsFinish (a flag-start LAP race after its
+            ' leader's last lap) and at least one row, that calls RaceEnd.
             Rcnt1 = 0
             rcnt = 0
             heatCnt = 0
@@ -632,7 +633,7 @@ Partial Public Class FormMain
 
             'レースが終了したら終了処理ヲ行う
             '終了台数とレース中台数、全体台数プラスして全体と同じレコード件数であれば終了
-            If mDecoder.RaceStatus = CDecoder.RaceStatusType.rsStart And Gcnt + Rcnt1 = dataTableMain.Rows.Count And dataTableMain.Rows.Count > 0 Then
+            If (mDecoder.RaceStatus = CDecoder.RaceStatusType.rsStart Or mDecoder.RaceStatus = CDecoder.RaceStatusType.rsFinish) And Gcnt + Rcnt1 = dataTableMain.Rows.Count And dataTableMain.Rows.Count > 0 Then
                 '全員終了しているので終了処理をcall
                 RaceEnd()
 
