@@ -104,7 +104,7 @@ Partial Class DialogStart
         Me.DataGridViewStartOrder.Name = "DataGridViewStartOrder"
         Me.DataGridViewStartOrder.ReadOnly = True
         Me.DataGridViewStartOrder.RowHeadersWidth = 20
-        Me.DataGridViewStartOrder.RowTemplate.Height = 25
+        Me.DataGridViewStartOrder.RowTemplate.Height = 27
         Me.DataGridViewStartOrder.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.DataGridViewStartOrder.Size = New System.Drawing.Size(757, 302)
         Me.DataGridViewStartOrder.TabIndex = 10

@@ -564,7 +564,7 @@ Partial Class FormMain
         '
         DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle1.BackColor = System.Drawing.Color.Black
-        DataGridViewCellStyle1.Font = New System.Drawing.Font("MS UI Gothic", 20.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        DataGridViewCellStyle1.Font = New System.Drawing.Font("MS UI Gothic", 15.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         DataGridViewCellStyle1.ForeColor = System.Drawing.Color.LightGreen
         Me.ColumnClass.DefaultCellStyle = DataGridViewCellStyle1
         Me.ColumnClass.HeaderText = "Class"
@@ -576,7 +576,7 @@ Partial Class FormMain
         '
         DataGridViewCellStyle7.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle7.BackColor = System.Drawing.Color.Black
-        DataGridViewCellStyle7.Font = New System.Drawing.Font("MS UI Gothic", 20.0!)
+        DataGridViewCellStyle7.Font = New System.Drawing.Font("MS UI Gothic", 15.0!)
         DataGridViewCellStyle7.ForeColor = System.Drawing.Color.LightGreen
         Me.ColumnName.DefaultCellStyle = DataGridViewCellStyle7
         Me.ColumnName.HeaderText = "Name"
@@ -588,7 +588,7 @@ Partial Class FormMain
         '
         DataGridViewCellStyle8.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleRight
         DataGridViewCellStyle8.BackColor = System.Drawing.Color.Black
-        DataGridViewCellStyle8.Font = New System.Drawing.Font("MS UI Gothic", 20.0!)
+        DataGridViewCellStyle8.Font = New System.Drawing.Font("MS UI Gothic", 15.0!)
         DataGridViewCellStyle8.ForeColor = System.Drawing.Color.LightGreen
         Me.ColumnTime.DefaultCellStyle = DataGridViewCellStyle8
         Me.ColumnTime.HeaderText = "Time"
@@ -620,7 +620,7 @@ Partial Class FormMain
         Me.DataGridViewMain.Name = "DataGridViewMain"
         Me.DataGridViewMain.ReadOnly = True
         Me.DataGridViewMain.RowHeadersWidth = 20
-        Me.DataGridViewMain.RowTemplate.Height = 25
+        Me.DataGridViewMain.RowTemplate.Height = 27
         Me.DataGridViewMain.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.DataGridViewMain.Size = New System.Drawing.Size(997, 405)
         Me.DataGridViewMain.TabIndex = 9
