@@ -682,12 +682,14 @@ Public Class CDecoder
                 Case CDecoder.RaceModeType.LAP
                     Select Case _startMode
                         Case CDecoder.StartModeType.smStagger
-                            If LapData.laps >= _raceLaps Then LapData.goalFlg = 1
+                            ' Error laps do not count toward the race laps, as they are left out of
+                            ' the saved laps.
+                            If LapData.laps - LapData.errorCnt >= _raceLaps Then LapData.goalFlg = 1
                         Case CDecoder.StartModeType.smFlag
                             ' In flag start, the first car to reach _raceLaps finishes the whole
                             ' race. Every other car then gets goalFlg on its next pass. In stagger
                             ' start each car finishes on its own lap count.
-                            If LapData.laps >= _raceLaps Then
+                            If LapData.laps - LapData.errorCnt >= _raceLaps Then
                                 _raceStatus = RaceStatusType.rsFinish
                             End If
 
