@@ -378,10 +378,11 @@ Partial Public Class FormMain
         Dim raceBest As String = ""
 
         ' The final round reads session results ordered by heat, then most laps, then shortest
-        ' session time. Other rounds read result_best.
+        ' session time, with best_time_laps and best_time as result_best has them (adjustments
+        ' added). Other rounds read result_best.
         If mEvent.RaceIdentify.RoundCD = CDecoder.RoundCdType.rcFinal Then
             order = " heat, laps desc, session_time"
-            result_table = "session_h"
+            result_table = "(select *, laps + lap_adjust best_time_laps, session_time + time_adjust * 1000 best_time from session_h)"
             raceBest = " and round_cd ='" + CInt(CDecoder.RoundCdType.rcFinal).ToString + "'"
 
         Else
