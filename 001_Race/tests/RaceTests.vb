@@ -1,0 +1,83 @@
+Imports System.Data.SQLite
+Imports System.Reflection
+
+''' <summary>
+''' A race as the program runs it: passings go through CDecoder.SetPassData (the decoder's lines
+''' reach it through a serial port, which Mono opens only on a device with modem lines), and
+''' FormMain's standings refresh reads the sessions back.
+''' </summary>
+Public Class RaceTests
+
+    ''' <summary>An event with one CP class of the given mode and length, stagger start, heat "Heat 1".</summary>
+    Private Shared Function NewEvent(pMode As CDecoder.RaceModeType, pLength As Integer, pEvent As CEvent) As CEvent
+        If FormMain.con.State <> ConnectionState.Open Then FormMain.mDecoder.DBOpen()
+        pEvent.EventID = pEvent.GetNewEventId()
+        pEvent.CPRaceCount = 1 : pEvent.QFRaceCount = 0 : pEvent.FinalRaceCount = 0
+        pEvent.Write()
+        Dim c As New CRaceClass With {.ID = 1, .EventId = pEvent.EventID, .CPRaceMode = pMode, .CPRaceTime = pLength}
+        c.Write(FormMain.con)
+        pEvent.FindByID(pEvent.EventID)
+        Return pEvent
+    End Function
+
+    Private Shared Sub Pass(pEvent As CEvent, pTP As String, pTime As Integer)
+        FormMain.mDecoder.SetPassData(Now.ToString("yyyy-MM-dd HH:mm:ss.fff"), pTP, pTime, 40, 100,
+                                      pEvent.EventID, pEvent.RaceIdentify.ClassID, pEvent.RaceIdentify.RoundCD,
+                                      pEvent.RaceIdentify.RoundNum, pEvent.RaceIdentify.HeatName)
+    End Sub
+
+    <Fact>
+    Public Sub PassingsBecomeLapsWithMinLapErrorsAndTheGoalAfterTheRaceLaps()
+        Dim ev As CEvent = NewEvent(CDecoder.RaceModeType.LAP, 3, New CEvent(FormMain.con))
+        ev.RaceIdentifySetFromCombo(0, 0, 0)
+        FormMain.mDecoder.RaceStart(ev)
+        Try
+            ' Lap 2 (5 s) is under lapMin (10 s); the third valid lap ends the race for this car.
+            For Each t As Integer In {10000, 22000, 27000, 39000, 51000, 63000}
+                Pass(ev, "7000001", t)
+            Next
+        Finally
+            FormMain.mDecoder.RaceStop()
+        End Try
+
+        Dim laps As New DataTable
+        Using da As New SQLiteDataAdapter("select d.lap, d.error_flg from session_d d, session_h h " &
+                                          "where d.session_id = h.session_id and h.event_id = " & ev.EventID & " order by d.lap", FormMain.con)
+            da.Fill(laps)
+        End Using
+        Assert.Equal({0, 1, 2, 3, 4}, laps.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("lap"))).ToArray())
+        Assert.Equal({0, 0, 1, 0, 0}, laps.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("error_flg"))).ToArray())
+        Using cmd As SQLiteCommand = FormMain.con.CreateCommand()
+            cmd.CommandText = "select laps || ' ' || session_time || ' ' || best_lap || ' ' || goal_flg from session_h where event_id = " & ev.EventID
+            Assert.Equal("3 41000 12000 1", cmd.ExecuteScalar().ToString())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StandingsListTheCarsByLapsAndTimeWithGaps()
+        Dim f As FormMain = Global.Race.My.MyProject.Forms.FormMain
+        NewEvent(CDecoder.RaceModeType.Endurance, 5, f.mEvent)
+        GetType(FormMain).GetMethod("UpdateRaceSelectComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        FormMain.mDecoder.RaceStart(f.mEvent)
+        Try
+            For Each p In {({"8000003", 500}), ({"8000001", 1000}), ({"8000002", 2000}), ({"8000001", 13000}), ({"8000003", 13500}),
+                           ({"8000002", 14500}), ({"8000001", 25000}), ({"8000003", 26500}), ({"8000002", 27000}),
+                           ({"8000001", 37000}), ({"8000002", 39500})}
+                Pass(f.mEvent, p(0), p(1))
+            Next
+            File.Delete("timingBoard.txt")
+            GetType(FormMain).GetMethod("UpdateViewMain", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        Finally
+            FormMain.mDecoder.RaceStop()
+        End Try
+
+        Dim rows = CType(f.DataGridViewMain.DataSource, DataTable).Rows.Cast(Of DataRow).ToArray()
+        Assert.Equal({"8000001", "8000002", "8000003"}, rows.Select(Function(r) r("TPNum").ToString).ToArray())
+        Assert.Equal({"3", "3", "2"}, rows.Select(Function(r) r("Laps").ToString).ToArray())
+        Assert.Equal({"", "1.500", "1 LAP"}, rows.Select(Function(r) r("Gap").ToString).ToArray())
+        Assert.Equal({"1", "2", "3"}, rows.Select(Function(r) r("NPos").ToString).ToArray())
+        ' The refresh ends by rewriting the board file with the same standings.
+        Assert.Equal({"8000001", "8000002", "8000003"}, File.ReadAllLines("timingBoard.txt").Skip(1).Select(Function(l) l.Split(vbTab)(1)).ToArray())
+    End Sub
+
+End Class
