@@ -108,6 +108,8 @@ Public Class DialogStart
         adapter.Fill(dataTableStartOrder)
         adapter.Dispose()
         With DataGridViewStartOrder
+            ' Rebinding makes the grid take up columns the other query added to the table.
+            .DataSource = Nothing
             .DataSource = dataTableStartOrder
             ' These are column positions, not names. Both queries return tp_no, CarNo, Name, Memo,
             ' Team, Check, Hit, Strength first, so index 4 is Team.
