@@ -336,7 +336,7 @@ Partial Public Class FormMain
             End With
             .Columns("Name").Width = 200
             .Columns("id").Visible = False
-            .Columns("TpNo").Visible = False
+            .Columns("TPNo").Visible = False
             .Columns("Team").Width = 150
             With .Columns("Total1")
                 .Width = 50
