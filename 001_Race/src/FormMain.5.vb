@@ -497,13 +497,15 @@ Partial Public Class FormMain
                     Exit Sub
                 End If
                 FormLap.SetLap(DataGridViewLapCheckSession.SelectedRows(0).Cells("session_id").Value.ToString, .SelectedRows(0).Cells("Lap").Value.ToString)
+                Dim mRoundCD As Integer = CInt(DataGridViewLapCheckSession.SelectedRows(0).Cells("round_cd").Value)
 
                 ' The grids are reloaded after the dialog so the changed lap and session totals
-                ' show.
+                ' show, and the round's results are re-totalled.
                 FormLap.ShowDialog()
                 ' 画面の更新
                 UpdateDataGridViewLapCheckSession()
                 UpdateDataGridViewLapCheckLap()
+                SummarizeResult(mEvent.RaceIdentify.EventID, GetClassIDfromComboText(ComboBoxLapCheckClass.SelectedItem), mRoundCD)
             End If
         End With
     End Sub
