@@ -424,13 +424,14 @@ Public Class CResult
         dr2 = New DataTable
         ' Drivers with no session row in a round keep 0 points, laps and time for it.
         For di = 1 To pRoundCount
-            ' This order decides the points: more laps first, then lower time.
-            o = "select * from session_h where " _
+            ' This order decides the points: more laps first, then lower time; time_adjust is in
+            ' seconds. Deleted sessions score nothing.
+            o = "select * from session_h where delete_flg = 0 and " _
                     & " event_id = " & pEventId.ToString _
                     & " and class_id = " & pClassId.ToString _
                     & " and round_cd = " & pSrcRoundId.ToString _
                     & " and round_num = " & di.ToString _
-                    & " order by (laps + lap_adjust) desc, (session_time + time_adjust)"
+                    & " order by (laps + lap_adjust) desc, (session_time + time_adjust * 1000)"
 
             od = New SQLiteDataAdapter(o, Me._connection)
             ' dr2 is reused for every round, so its rows are cleared before each fill.
@@ -450,7 +451,7 @@ Public Class CResult
                 If dn >= 0 Then 'exist
                     With dr2.Rows(row)
                         laps = .Item("laps") + .Item("lap_adjust")
-                        time = .Item("session_time") + .Item("time_adjust")
+                        time = .Item("session_time") + .Item("time_adjust") * 1000
                     End With
                     With list(dn)
                         .Laps(di) = laps
