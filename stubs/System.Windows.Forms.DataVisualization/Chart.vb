@@ -54,6 +54,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Sub New()
             DoubleBuffered = True
             BackColor = Color.White
+            AddHandler DataPointCollection.Changed, AddressOf Invalidate
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
@@ -198,6 +199,19 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
     Public Class DataPointCollection
         Inherits Collection(Of DataPoint)
+
+        ' Charts repaint when points come or go.
+        Friend Shared Event Changed()
+
+        Protected Overrides Sub InsertItem(index As Integer, item As DataPoint)
+            MyBase.InsertItem(index, item)
+            RaiseEvent Changed()
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            RaiseEvent Changed()
+        End Sub
 
         ' A Date x is kept as an OLE date number; a null y (DBNull) as NaN, which is not drawn.
         Public Function AddXY(xValue As Object, ParamArray yValue As Object()) As Integer
