@@ -83,7 +83,7 @@ namespace TimingBoardHD
 			{
 				return;
 			}
-			this.LabelTitle.Text = head[0] + "   " + head[3] + "   " + head[4] + "   " + head[5] + " min";
+			this.LabelTitle.Text = head[0] + "   " + head[3] + "   " + head[4] + "   " + head[5];
 			List<string[]> drivers = new List<string[]>();
 			for (int i = 1; i < lines.Length; i++)
 			{

@@ -20,7 +20,7 @@ public class BoardTest
 		using (FormMain form = new FormMain())
 		{
 			form.ReadBoard();
-			Assert.Equal("Spring Cup   GT   Heat 2   5 min", form.LabelTitle.Text);
+			Assert.Equal("Spring Cup   GT   Heat 2   5", form.LabelTitle.Text);
 			Assert.Equal(2, form.Rows.Count);
 			UserControlRaceRow row = form.Rows[1];
 			Assert.Equal(new[] { "#7", "Hanako Satō", "Team B", "6", "01:01.000", "", "9.001", "P2", "*" }, new[] {

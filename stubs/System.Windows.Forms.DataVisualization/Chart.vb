@@ -129,6 +129,16 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Add(s)
             Return s
         End Function
+
+        Protected Overrides Sub InsertItem(index As Integer, item As Series)
+            MyBase.InsertItem(index, item)
+            DataPointCollection.OnChanged()
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            DataPointCollection.OnChanged()
+        End Sub
     End Class
 
     Public MustInherit Class ChartNamedElement
@@ -200,17 +210,21 @@ Namespace System.Windows.Forms.DataVisualization.Charting
     Public Class DataPointCollection
         Inherits Collection(Of DataPoint)
 
-        ' Charts repaint when points come or go.
+        ' Charts repaint when series or points come or go.
         Friend Shared Event Changed()
+
+        Friend Shared Sub OnChanged()
+            RaiseEvent Changed()
+        End Sub
 
         Protected Overrides Sub InsertItem(index As Integer, item As DataPoint)
             MyBase.InsertItem(index, item)
-            RaiseEvent Changed()
+            OnChanged()
         End Sub
 
         Protected Overrides Sub ClearItems()
             MyBase.ClearItems()
-            RaiseEvent Changed()
+            OnChanged()
         End Sub
 
         ' A Date x is kept as an OLE date number; a null y (DBNull) as NaN, which is not drawn.
