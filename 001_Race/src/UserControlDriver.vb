@@ -85,7 +85,7 @@ Public Class UserControlDriver
     End Sub
 
     Private Sub Card_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp, LabelName.MouseUp, LabelTPN.MouseUp
-        Dim scrolled As Point = CType(Me.Parent, ScrollableControl).AutoScrollPosition
+        Dim scrolled As Point = CType(Me.FindForm(), FormHeatEdit).AutoScrollPos
         Dim newHeat As Integer = Math.Min(Math.Max((Me.Left - scrolled.X + SlotWidth \ 2) \ SlotWidth + 1, 1), HeatMax)
         Dim newCarNo As Integer = Math.Min(Math.Max((Me.Top - scrolled.Y + SlotHeight \ 2) \ SlotHeight + 1, 1), CarNoMax)
         Me.MovedFlg = True
