@@ -269,59 +269,63 @@ Public Class CDecoder
     ''' Runs for each received line. It only parses and queues. The timers then drain the queues.
     ''' </summary>
     Private Sub SerialPortDecoder_DataReceived(sender As Object, e As System.IO.Ports.SerialDataReceivedEventArgs)
-        Do While CType(sender, IO.Ports.SerialPort).IsOpen And CType(sender, IO.Ports.SerialPort).BytesToRead > 0
-            Dim s As String = CType(sender, IO.Ports.SerialPort).ReadLine
-            ' Spaces become tabs so every field can be split on tab. Field 1 is the decoder ID and
-            ' field 2 the record sequence number. The second character of the line gives the
-            ' record type.
-            s = s.Replace(" ", vbTab)
+        Do While CType(sender, IO.Ports.SerialPort).IsOpen AndAlso CType(sender, IO.Ports.SerialPort).BytesToRead > 0
+            ' A line that is cut short, malformed or not ended in time is skipped.
+            Try
+                Dim s As String = CType(sender, IO.Ports.SerialPort).ReadLine
+                ' Spaces become tabs so every field can be split on tab. Field 1 is the decoder ID and
+                ' field 2 the record sequence number. The second character of the line gives the
+                ' record type.
+                s = s.Replace(" ", vbTab)
 
-            If s.Substring(1, 1) = "@" Then
-                Dim PD As New PassingDataMylaps
-                With PD
-                    .ReciveDateTime = Now()
-                    .DecoderID = CInt(s.Split(CChar(vbTab))(1))
-                    .RecordSeqNum = CInt(s.Split(CChar(vbTab))(2))
-                    .TransponderNumber = s.Split(CChar(vbTab))(3)
-                    ' The decoder sends seconds with a fraction. TimeInSeconds holds milliseconds,
-                    ' so "12.345" becomes 12345. Every lap and session time in this class uses
-                    ' that unit.
-                    .TimeInSeconds = CInt(CDbl(s.Split(CChar(vbTab))(4)) * 1000)
-                    .NumberOfHit = CInt(s.Split(CChar(vbTab))(5))
-                    .SignalStrength = CInt(s.Split(CChar(vbTab))(6))
-                End With
-                DecoderIDMylaps = PD.DecoderID
-                PassDataQMylaps.Enqueue(PD)
-
-            ElseIf s.Substring(1, 1) = "#" Then
-                Dim SD As New StatusDataMylaps
-                With SD
-                    .ReciveDateTime = Now()
-                    .DecoderID = CInt(s.Split(CChar(vbTab))(1))
-                    .RecordSeqNum = CInt(s.Split(CChar(vbTab))(2))
-                    .NoiseValue = CInt(s.Split(CChar(vbTab))(3))
-                End With
-                DecoderIDMylaps = SD.DecoderID
-
-                StatusDataQMylaps.Enqueue(SD)
-                ' Only status records count as the heartbeat. They mark the decoder connected and
-                ' clear the watchdog, while passing and time records do not.
-                _DecoderConnected = True
-                WatxhDogClear = True
-            ElseIf s.Substring(1, 1) = "$" Then
-                If CInt(s.Split(CChar(vbTab))(3)) = "10" Then
-                    Dim TD As New TimeDataMylaps
-                    With TD
+                If s.Substring(1, 1) = "@" Then
+                    Dim PD As New PassingDataMylaps
+                    With PD
                         .ReciveDateTime = Now()
                         .DecoderID = CInt(s.Split(CChar(vbTab))(1))
                         .RecordSeqNum = CInt(s.Split(CChar(vbTab))(2))
+                        .TransponderNumber = s.Split(CChar(vbTab))(3)
+                        ' The decoder sends seconds with a fraction. TimeInSeconds holds milliseconds,
+                        ' so "12.345" becomes 12345. Every lap and session time in this class uses
+                        ' that unit.
                         .TimeInSeconds = CInt(CDbl(s.Split(CChar(vbTab))(4)) * 1000)
+                        .NumberOfHit = CInt(s.Split(CChar(vbTab))(5))
+                        .SignalStrength = CInt(s.Split(CChar(vbTab))(6))
                     End With
-                    DecoderIDMylaps = TD.DecoderID
+                    DecoderIDMylaps = PD.DecoderID
+                    PassDataQMylaps.Enqueue(PD)
 
-                    TimeDataQMylaps.Enqueue(TD)
+                ElseIf s.Substring(1, 1) = "#" Then
+                    Dim SD As New StatusDataMylaps
+                    With SD
+                        .ReciveDateTime = Now()
+                        .DecoderID = CInt(s.Split(CChar(vbTab))(1))
+                        .RecordSeqNum = CInt(s.Split(CChar(vbTab))(2))
+                        .NoiseValue = CInt(s.Split(CChar(vbTab))(3))
+                    End With
+                    DecoderIDMylaps = SD.DecoderID
+
+                    StatusDataQMylaps.Enqueue(SD)
+                    ' Only status records count as the heartbeat. They mark the decoder connected and
+                    ' clear the watchdog, while passing and time records do not.
+                    _DecoderConnected = True
+                    WatxhDogClear = True
+                ElseIf s.Substring(1, 1) = "$" Then
+                    If CInt(s.Split(CChar(vbTab))(3)) = "10" Then
+                        Dim TD As New TimeDataMylaps
+                        With TD
+                            .ReciveDateTime = Now()
+                            .DecoderID = CInt(s.Split(CChar(vbTab))(1))
+                            .RecordSeqNum = CInt(s.Split(CChar(vbTab))(2))
+                            .TimeInSeconds = CInt(CDbl(s.Split(CChar(vbTab))(4)) * 1000)
+                        End With
+                        DecoderIDMylaps = TD.DecoderID
+
+                        TimeDataQMylaps.Enqueue(TD)
+                    End If
                 End If
-            End If
+            Catch ex As Exception
+            End Try
         Loop
     End Sub
 

@@ -3,8 +3,9 @@ Imports System.Reflection
 
 ''' <summary>
 ''' A race as the program runs it: passings go through CDecoder.SetPassData (the decoder's lines
-''' reach it through a serial port, which Mono opens only on a device with modem lines), and
-''' FormMain's standings refresh reads the sessions back.
+''' reach it through a serial port, which Mono opens only on a device with modem lines, so the
+''' serial handler is given a port that reads a pipe), and FormMain's standings refresh reads the
+''' sessions back.
 ''' </summary>
 Public Class RaceTests
 
@@ -51,6 +52,38 @@ Public Class RaceTests
             cmd.CommandText = "select laps || ' ' || session_time || ' ' || best_lap || ' ' || goal_flg from session_h where event_id = " & ev.EventID
             Assert.Equal("3 41000 12000 1", cmd.ExecuteScalar().ToString())
         End Using
+    End Sub
+
+    Private Declare Function pipe Lib "libc" (fds As Integer()) As Integer
+    Private Declare Function write Lib "libc" (fd As Integer, buf As Byte(), n As IntPtr) As IntPtr
+    Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    ''' <summary>CDecoder's serial handler reads the text as Mono's SerialPort reads a device, here from a pipe.</summary>
+    Private Shared Function DecoderReads(pText As String) As Queue(Of PassingDataMylaps)
+        Dim fds(1) As Integer
+        pipe(fds)
+        Dim bytes As Byte() = System.Text.Encoding.ASCII.GetBytes(pText)
+        write(fds(1), bytes, New IntPtr(bytes.Length))
+        Dim port As New IO.Ports.SerialPort With {.NewLine = vbCrLf}
+        Dim stream As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(IO.Ports.SerialPort).Assembly.GetType("System.IO.Ports.SerialPortStream"))
+        stream.GetType().GetField("fd", Hidden).SetValue(stream, fds(0))
+        GetType(IO.Ports.SerialPort).GetField("stream", Hidden).SetValue(port, stream)
+        GetType(IO.Ports.SerialPort).GetField("is_open", Hidden).SetValue(port, True)
+        Dim q = CType(GetType(CDecoder).GetField("PassDataQMylaps", Hidden).GetValue(FormMain.mDecoder), Queue(Of PassingDataMylaps))
+        q.Clear()
+        GetType(CDecoder).GetMethod("SerialPortDecoder_DataReceived", Hidden).Invoke(FormMain.mDecoder, {port, Nothing})
+        Return q
+    End Function
+
+    Private Shared Function Passing(pTP As String, pTime As String) As String
+        Return Chr(1) & "@" & vbTab & "1" & vbTab & "7" & vbTab & pTP & vbTab & pTime & vbTab & "40" & vbTab & "100" & vbCrLf
+    End Function
+
+    <Fact>
+    Public Sub DecoderLinesThatDoNotParseAreSkipped()
+        ' An empty line, a cut-short passing, a malformed time, a good passing, and a line not ended yet.
+        Dim q = DecoderReads(vbCrLf & Chr(1) & "@" & vbTab & "1" & vbCrLf & Passing("7000009", "12.3x5") & Passing("7000009", "12.345") & Chr(1) & "#" & vbTab & "1")
+        Assert.Equal({12345}, q.Select(Function(p) p.TimeInSeconds).ToArray())
     End Sub
 
     <Fact>
