@@ -286,9 +286,9 @@ Public Class CDecoder
                         .RecordSeqNum = CInt(s.Split(CChar(vbTab))(2))
                         .TransponderNumber = s.Split(CChar(vbTab))(3)
                         ' The decoder sends seconds with a fraction. TimeInSeconds holds milliseconds,
-                        ' so "12.345" becomes 12345. Every lap and session time in this class uses
-                        ' that unit.
-                        .TimeInSeconds = CInt(CDbl(s.Split(CChar(vbTab))(4)) * 1000)
+                        ' so "12.345" becomes 12345 (a decimal point whatever the culture). Every lap
+                        ' and session time in this class uses that unit.
+                        .TimeInSeconds = CInt(Double.Parse(s.Split(CChar(vbTab))(4), Globalization.CultureInfo.InvariantCulture) * 1000)
                         .NumberOfHit = CInt(s.Split(CChar(vbTab))(5))
                         .SignalStrength = CInt(s.Split(CChar(vbTab))(6))
                     End With
@@ -317,7 +317,7 @@ Public Class CDecoder
                             .ReciveDateTime = Now()
                             .DecoderID = CInt(s.Split(CChar(vbTab))(1))
                             .RecordSeqNum = CInt(s.Split(CChar(vbTab))(2))
-                            .TimeInSeconds = CInt(CDbl(s.Split(CChar(vbTab))(4)) * 1000)
+                            .TimeInSeconds = CInt(Double.Parse(s.Split(CChar(vbTab))(4), Globalization.CultureInfo.InvariantCulture) * 1000)
                         End With
                         DecoderIDMylaps = TD.DecoderID
 
@@ -763,7 +763,8 @@ DriverName, ClassName, GarageNs, CarNum)
 
 
             If My.Settings.timeRead Then
-                mMTSound.SetTimeSoundQ((pLapData.lapTime / 1000).ToString("0.000"))
+                ' The read-out splits the time at a decimal point, so it is written without the culture's.
+                mMTSound.SetTimeSoundQ((pLapData.lapTime / 1000).ToString("0.000", Globalization.CultureInfo.InvariantCulture))
             Else
                 mMTSound.PlayPassSound()
             End If

@@ -87,6 +87,31 @@ Public Class RaceTests
     End Sub
 
     <Fact>
+    Public Sub LapTimesKeepTheirPointUnderACommaCulture()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Dim sounds As CMTSound = FormMain.mDecoder.mMTSound
+        ' A read-out whose playing thread is stopped, so that what is queued for it stays.
+        FormMain.mDecoder.mMTSound = New CMTSound
+        Dim timeSound As Object = GetType(CMTSound).GetField("mTimeSound", Hidden).GetValue(FormMain.mDecoder.mMTSound)
+        Dim player As Threading.Thread = GetType(CTimeSound).GetField("PlaySoundThread", Hidden).GetValue(timeSound)
+        player.Abort() : player.Join()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal(12345, DecoderReads(Passing("7000010", "12.345")).Dequeue().TimeInSeconds)
+            Dim ev As CEvent = NewEvent(CDecoder.RaceModeType.LAP, 3, New CEvent(FormMain.con))
+            ev.RaceIdentifySetFromCombo(0, 0, 0)
+            FormMain.mDecoder.RaceStart(ev)
+            Pass(ev, "7000010", 10000)
+            Pass(ev, "7000010", 22500)
+            FormMain.mDecoder.RaceStop()
+            Assert.Equal({"0.000", "12.500"}, GetType(CTimeSound).GetField("SoundList", Hidden).GetValue(timeSound))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            FormMain.mDecoder.mMTSound = sounds
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub StandingsListTheCarsByLapsAndTimeWithGaps()
         Dim f As FormMain = Global.Race.My.MyProject.Forms.FormMain
         NewEvent(CDecoder.RaceModeType.Endurance, 5, f.mEvent)
