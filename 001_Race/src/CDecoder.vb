@@ -293,7 +293,9 @@ Public Class CDecoder
                         .SignalStrength = CInt(s.Split(CChar(vbTab))(6))
                     End With
                     DecoderIDMylaps = PD.DecoderID
-                    PassDataQMylaps.Enqueue(PD)
+                    SyncLock PassDataQMylaps
+                        PassDataQMylaps.Enqueue(PD)
+                    End SyncLock
 
                 ElseIf s.Substring(1, 1) = "#" Then
                     Dim SD As New StatusDataMylaps
@@ -305,7 +307,9 @@ Public Class CDecoder
                     End With
                     DecoderIDMylaps = SD.DecoderID
 
-                    StatusDataQMylaps.Enqueue(SD)
+                    SyncLock StatusDataQMylaps
+                        StatusDataQMylaps.Enqueue(SD)
+                    End SyncLock
                     ' Only status records count as the heartbeat. They mark the decoder connected and
                     ' clear the watchdog, while passing and time records do not.
                     _DecoderConnected = True
@@ -321,7 +325,9 @@ Public Class CDecoder
                         End With
                         DecoderIDMylaps = TD.DecoderID
 
-                        TimeDataQMylaps.Enqueue(TD)
+                        SyncLock TimeDataQMylaps
+                            TimeDataQMylaps.Enqueue(TD)
+                        End SyncLock
                     End If
                 End If
             Catch ex As Exception
@@ -376,8 +382,12 @@ Public Class CDecoder
         LapDatas.Clear()
         _nowLaps = 0
 
-        PassDataQMylaps.Clear()
-        TimeDataQMylaps.Clear()
+        SyncLock PassDataQMylaps
+            PassDataQMylaps.Clear()
+        End SyncLock
+        SyncLock TimeDataQMylaps
+            TimeDataQMylaps.Clear()
+        End SyncLock
         decoderStartTimeSet = False
         ' decoderStartTimeSet is cleared first, so the reply to this request becomes the flag
         ' start time.
@@ -399,7 +409,9 @@ Public Class CDecoder
     End Sub
 
     Public Function SerialConnect(ByVal pComPortName As String, Optional ByVal pRC2Mode As Boolean = True) As Boolean
-        PassDataQMylaps.Clear()
+        SyncLock PassDataQMylaps
+            PassDataQMylaps.Clear()
+        End SyncLock
         If SerialPortDecoder.IsOpen Then
             SerialClose()
         End If
@@ -450,26 +462,28 @@ Public Class CDecoder
 
     Private Sub PassDataProcess(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Select Case _raceStatus
-                Case CDecoder.RaceStatusType.rsStop
-                    Do While PassDataQMylaps.Count > 0
-                        PassDataQMylaps.Clear()
-                    Loop
+            SyncLock PassDataQMylaps
+                Select Case _raceStatus
+                    Case CDecoder.RaceStatusType.rsStop
+                        Do While PassDataQMylaps.Count > 0
+                            PassDataQMylaps.Clear()
+                        Loop
 
-                Case CDecoder.RaceStatusType.rsStart, CDecoder.RaceStatusType.rsFinish
-                    Do While PassDataQMylaps.Count > 0
-                        Dim PD As PassingDataMylaps = PassDataQMylaps.Dequeue
+                    Case CDecoder.RaceStatusType.rsStart, CDecoder.RaceStatusType.rsFinish
+                        Do While PassDataQMylaps.Count > 0
+                            Dim PD As PassingDataMylaps = PassDataQMylaps.Dequeue
 
-                        With PD
-                            SetPassData(.ReciveDateTime.ToString("yyyy-MM-dd HH:mm:ss.fff"), .TransponderNumber, .TimeInSeconds, .NumberOfHit, .SignalStrength, EventID, ClassId, _roundCd, _roundNum, HeatName)
-                        End With
-                    Loop
-                Case CDecoder.RaceStatusType.rsCheck
-                    Do While PassDataQMylaps.Count > 0
-                        Dim PD As PassingDataMylaps = PassDataQMylaps.Dequeue
-                        TPCheckQ.Enqueue(PD)
-                    Loop
-            End Select
+                            With PD
+                                SetPassData(.ReciveDateTime.ToString("yyyy-MM-dd HH:mm:ss.fff"), .TransponderNumber, .TimeInSeconds, .NumberOfHit, .SignalStrength, EventID, ClassId, _roundCd, _roundNum, HeatName)
+                            End With
+                        Loop
+                    Case CDecoder.RaceStatusType.rsCheck
+                        Do While PassDataQMylaps.Count > 0
+                            Dim PD As PassingDataMylaps = PassDataQMylaps.Dequeue
+                            TPCheckQ.Enqueue(PD)
+                        Loop
+                End Select
+            End SyncLock
 
         Catch ex As Exception
             PostExceptionLog("CDecoder.PassDataProcess", ex.Message)
@@ -481,15 +495,17 @@ Public Class CDecoder
     ''' replies still queued wait for the next tick.
     ''' </summary>
     Private Sub TimeDataProcess(ByVal sender As Object, ByVal e As EventArgs)
-        Do While TimeDataQMylaps.Count > 0
-            Dim TD As TimeDataMylaps = TimeDataQMylaps.Dequeue
-            If Not decoderStartTimeSet Then
-                SetStartTime(TD.TimeInSeconds)
-                Exit Sub
-            End If
+        SyncLock TimeDataQMylaps
+            Do While TimeDataQMylaps.Count > 0
+                Dim TD As TimeDataMylaps = TimeDataQMylaps.Dequeue
+                If Not decoderStartTimeSet Then
+                    SetStartTime(TD.TimeInSeconds)
+                    Exit Sub
+                End If
 
-            ChkTimeOutAll(TD.TimeInSeconds)
-        Loop
+                ChkTimeOutAll(TD.TimeInSeconds)
+            Loop
+        End SyncLock
 
     End Sub
 
@@ -917,12 +933,14 @@ DriverName, ClassName, GarageNs, CarNum)
     End Sub
 
     Private Sub StatusDataProcess()
-        Do While StatusDataQMylaps.Count > 0
-            Dim SD As StatusDataMylaps = StatusDataQMylaps.Dequeue
-            With SD
-                mNoise.SetData(.NoiseValue)
-            End With
-        Loop
+        SyncLock StatusDataQMylaps
+            Do While StatusDataQMylaps.Count > 0
+                Dim SD As StatusDataMylaps = StatusDataQMylaps.Dequeue
+                With SD
+                    mNoise.SetData(.NoiseValue)
+                End With
+            Loop
+        End SyncLock
         ' The text is rebuilt on every tick, even when no status record arrived.
         _noiseStatStr = "Last:" & mNoise.DataLast.ToString & " Max:" & mNoise.DataMax.ToString & " Min:" & mNoise.DataMin.ToString & " Ave:" & mNoise.DataAve.ToString & " CN:" & mNoise.DataCont.ToString
 
