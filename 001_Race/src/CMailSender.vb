@@ -88,7 +88,11 @@ Public Class CMailSender
             ' dropped, not retried.
             Dim sendCount As Integer = MailQ.Count
             For i As Integer = 0 To sendCount - 1
-                SendMail(MailQ.Dequeue)
+                Dim sessionID As Integer
+                SyncLock MailQ
+                    sessionID = MailQ.Dequeue
+                End SyncLock
+                SendMail(sessionID)
             Next
             ' This is the number of sessions attempted, not the number sent successfully.
             result = sendCount
@@ -110,7 +114,9 @@ Public Class CMailSender
     ''' There is no check for duplicates. A session queued twice is mailed twice.
     ''' </summary>
     Public Sub SetMailQ(ByVal pSessionID As Integer)
-        MailQ.Enqueue(pSessionID)
+        SyncLock MailQ
+            MailQ.Enqueue(pSessionID)
+        End SyncLock
     End Sub
 
     ''' <summary>
