@@ -160,14 +160,15 @@ Public Class CMailSender
 
         mail_text = mDB.GetLapHeader(pSesionID)
         Dim LapBody As String = mDB.GetLapBody(pSesionID)
-        ' The form body puts the lap header and lap body together as one mail_text field.
+        ' The form body puts the lap header and lap body together as one mail_text field. Values
+        ' are URL-encoded, so an & + = or % in them stays part of the value.
         Dim str As String = _
-            "to=" & toMail & _
-            "&from=" & fromMail & _
+            "to=" & WebUtility.UrlEncode(toMail) & _
+            "&from=" & WebUtility.UrlEncode(fromMail) & _
             "&key=" & pwd & _
-            "&mail_subject=" & mail_subject & _
+            "&mail_subject=" & WebUtility.UrlEncode(mail_subject) & _
             "&cult=" & strLang & _
-            "&mail_text=" & mail_text & LapBody
+            "&mail_text=" & WebUtility.UrlEncode(mail_text & LapBody)
 
         Dim myWebClient As New WebClient()
         myWebClient.Encoding = SJISenc

@@ -51,6 +51,30 @@ Public Class WebTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub LapMailKeepsAPlusAndAnAmpersandInItsFields()
+        Dim data As String = Path.Combine(Path.GetTempPath(), "web-" & Guid.NewGuid().ToString("N"))
+        Dim web As Process = StartStandIn(data)
+        Dim settings As Global.Race.My.MySettings = Global.Race.My.MySettings.Default
+        Dim saved As String() = {settings.mailAddress, settings.trackName}
+        Try
+            settings.lapMail = True
+            settings.mailAddress = "taro+laps@example.com"
+            settings.trackName = "Hill & Dale"
+            ' Session 0 is the sample mail to the address in the settings.
+            Assert.True(New CMailSender(New CDatabase(FormMain.AppModeType.Practice)).LapMailNow(0))
+        Finally
+            settings.lapMail = False
+            settings.mailAddress = saved(0)
+            settings.trackName = saved(1)
+            web.Kill()
+            web.WaitForExit()
+        End Try
+        Dim fields As String() = File.ReadAllLines(Path.Combine(data, "lap_mail.log"))(0).Split(vbTab)
+        Assert.Contains("to=taro+laps@example.com", fields)
+        Assert.Contains("mail_subject=Lap Time Mail Service - Hill & Dale -", fields)
+    End Sub
+
     ' Starts the stand-in on a free port and sends the program's requests to it; returns once it listens.
     Private Shared Function StartStandIn(dataDir As String) As Process
         Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)

@@ -65,13 +65,14 @@ Module WebStandIn
                 answer = IO.File.ReadAllText(file, utf8).TrimEnd(ChrW(13), ChrW(10))
                 Return 200
 
-            Case "log.vendor.example/race/pg_status.php"
-                ' CLogger.PostPGStatus (fire and forget): one line per post, every field as name=value.
+            Case "log.vendor.example/race/pg_status.php", "timing.example/practice/lap_mail.php"
+                ' CLogger.PostPGStatus (fire and forget) and CMailSender.SendMail: one line per post in
+                ' pg_status.log or lap_mail.log, every field as name=value.
                 Dim line As New StringBuilder(Now.ToString("yyyy-MM-dd HH:mm:ss"))
                 For Each name As String In form.AllKeys
                     line.Append(vbTab & name & "=" & form(name).Replace(vbCr, " ").Replace(vbLf, " "))
                 Next
-                IO.File.AppendAllText(Path.Combine(dataDir, "pg_status.log"), line.ToString() & vbLf, utf8)
+                IO.File.AppendAllText(Path.Combine(dataDir, Path.GetFileNameWithoutExtension(req.Url.AbsolutePath) & ".log"), line.ToString() & vbLf, utf8)
                 answer = "OK"
                 Return 200
 
