@@ -26,23 +26,30 @@ Public Class CStartSound
 
     End Sub
     Public Sub ClearSoundQ()
-        SoundList.Clear()
+        SyncLock SoundList
+            SoundList.Clear()
+        End SyncLock
     End Sub
     Public Sub SetSoundQ(ByVal pSoundString As String)
-        SoundList.Add(pSoundString)
+        SyncLock SoundList
+            SoundList.Add(pSoundString)
+        End SyncLock
     End Sub
 
     Private Sub PlayStartOrderSoundT()
-        PlayLeftCount = SoundList.Count
-        ' Count is checked every loop, so items added during play are also played.
-        While SoundList.Count > 0
-            PlayStartCall(SoundList(0))
-            SoundList.RemoveAt(0)
-            ' Play returns at once, so the gap runs from the start of each call. startCallGap
-            ' is in seconds, for example 1.5 gives 1500 ms. The gap also follows the last
-            ' call.
-            Threading.Thread.Sleep(CType(My.Settings.startCallGap * 1000, Integer))
-        End While
+        SyncLock SoundList
+            PlayLeftCount = SoundList.Count
+            ' Count is checked every loop, so items added during play are also played.
+            While SoundList.Count > 0
+                PlayStartCall(SoundList(0))
+                SoundList.RemoveAt(0)
+                ' Play returns at once, so the gap runs from the start of each call. startCallGap
+                ' is in seconds, for example 1.5 gives 1500 ms. The gap also follows the last
+                ' call. The list is let go during the gap, so ClearSoundQ and SetSoundQ wait
+                ' only for a call to start.
+                Threading.Monitor.Wait(SoundList, CType(My.Settings.startCallGap * 1000, Integer))
+            End While
+        End SyncLock
         PlayLeftCount = 0
     End Sub
 
