@@ -33,7 +33,9 @@ Public Class CTimeSound
     Public Sub SetSoundQ(ByVal pSoundString As String)
         ' Adds only while Count is 5 or less, so at most 6 items are pending. Further items
         ' are dropped.
-        If SoundList.Count <= 5 Then SoundList.Add(pSoundString)
+        SyncLock SoundList
+            If SoundList.Count <= 5 Then SoundList.Add(pSoundString)
+        End SyncLock
     End Sub
 
     Public Sub PlayPassSound()
@@ -224,7 +226,9 @@ Public Class CTimeSound
                     ' The item is removed only after it has played, so it counts toward the
                     ' 6-item limit while playing.
                     PlaySound(SoundList(0))
-                    SoundList.RemoveAt(0)
+                    SyncLock SoundList
+                        SoundList.RemoveAt(0)
+                    End SyncLock
 
                 Next
 
