@@ -309,7 +309,7 @@ Public Class CTimeSound
                 Dim bw As New BinaryWriter(mstm)
 
                 'チャンクサイズの設定
-                Dim newCkSize As Integer = CType(mstm.Length, Integer)
+                Dim newCkSize As Integer = CType(mstm.Length - 8, Integer)
                 bw.Seek(4, SeekOrigin.Begin) 'Positionを4の位置に移動
                 bw.Write(newCkSize)
 
