@@ -211,7 +211,7 @@ Public Class CLiveRace
             sid = (New System.Security.Principal.SecurityIdentifier(DirectCast(dirEntry.Properties("objectSid")(0), Byte()), 0).Value)
         End Using
 
-        Return sid.Substring(0, sid.Length - 5)
+        Return sid.Substring(0, sid.LastIndexOf("-"c))
     End Function
 #End Region
 

@@ -90,9 +90,9 @@ Public Class CPCInfo
             ' them to the string form.
             userSID = New SecurityIdentifier(DirectCast(ade.Properties("objectSid")(0), Byte()), 0).Value
         End Using
-        ' Drops the last 5 characters. For example, "S-1-5-21-1-2-3-1001" becomes
-        ' "S-1-5-21-1-2-3".
-        GetSID = userSID.Substring(0, userSID.Length - 5)
+        ' Drops the last "-" and the user's relative ID after it. For example, "S-1-5-21-1-2-3-1001"
+        ' becomes "S-1-5-21-1-2-3".
+        GetSID = userSID.Substring(0, userSID.LastIndexOf("-"c))
     End Function
 
     Function GetCPUName() As String
