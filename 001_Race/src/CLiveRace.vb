@@ -39,7 +39,7 @@ Public Class CLiveRace
         For m = 0 To heatNames.Count - 1
             Dim strTemp() As String = heatNames(m).Split("\"c, "/"c)
             heatName = strTemp(strTemp.Count - 1)
-            resultFiles = IO.Directory.GetFiles(heatNames(m), "*", SearchOption.AllDirectories)
+            resultFiles = IO.Directory.GetFiles(heatNames(m), "*", SearchOption.TopDirectoryOnly)
             For n = 0 To resultFiles.Count - 1
 
                 If GetCsvFileToStr(resultFiles(n), resultBody) Then
