@@ -58,10 +58,10 @@ Public Class CLogger
                                 "&cpu_name=" & mPCInfo.CPUName & "&os_name=" & mPCInfo.OSName &
                                 "&cult_name=" & mPCInfo.CurrentCultureName & "&total_mem=" & mPCInfo.TotalPhysicalMemory.ToString &
                                 "&available_mem=" & mPCInfo.AvailablePhysicalMemory.ToString & "&window_size=" & mPCInfo.WindowSize &
-                                "&memo=" & pMemo & "&pg_ver=" & My.Application.Info.Version.ToString &
+                                "&memo=" & Net.WebUtility.UrlEncode(pMemo) & "&pg_ver=" & My.Application.Info.Version.ToString &
                                 "&decoder_id=0&first_date=" & mLicense.FirstDate &
                                 "&cnt_driver=" & GetCntDriver.ToString & "&cnt_run=" & GetCntRun.ToString & "&cnt_lap=" & GetCntLap().ToString &
-                                "&user_name=" & mLicense.UserName & "&license_plan=" & mLicense.LicensePlan & "&expire_date=" & mLicense.ExpireDate &
+                                "&user_name=" & Net.WebUtility.UrlEncode(mLicense.UserName) & "&license_plan=" & mLicense.LicensePlan & "&expire_date=" & mLicense.ExpireDate &
                                 "&track_name=" & My.MySettings.Default.trackName.Replace("&", "and")
 
         ' WebClientの作成
