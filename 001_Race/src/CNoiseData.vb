@@ -180,16 +180,19 @@ Public Class CNoiseData
 
     Public Sub DeleteAllNoiseData()
         OpenDB()
-        Command = _connection.CreateCommand
-        Command.CommandText = "delete from noise_data"
-        Command.ExecuteNonQuery()
-        Command.Dispose()
+        Try
+            Command = _connection.CreateCommand
+            Command.CommandText = "delete from noise_data"
+            Command.ExecuteNonQuery()
+            Command.Dispose()
 
-        Command = _connection.CreateCommand
-        ' VACUUM shrinks the file after the delete and cannot run inside a transaction.
-        Command.CommandText = "VACUUM"
-        Command.ExecuteNonQuery()
-        Command.Dispose()
-        CloseDB()
+            Command = _connection.CreateCommand
+            ' VACUUM shrinks the file after the delete and cannot run inside a transaction.
+            Command.CommandText = "VACUUM"
+            Command.ExecuteNonQuery()
+            Command.Dispose()
+        Finally
+            CloseDB()
+        End Try
     End Sub
 End Class
