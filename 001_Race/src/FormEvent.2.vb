@@ -229,6 +229,19 @@ Partial Public Class FormEvent
             tdr.Rows.Clear()
             dr.Fill(tdr)
             dr.Dispose()
+            ' As on the heat sheets, a heading may not use the last row, so it stays in the column of
+            ' its first driver.
+            If DriverListLineNo > (MaxRow - 1) Then
+                DriverListLineNo = 0
+                DriverListColNo += 1
+
+                If DriverListColNo > (MaxCols - 1) Then
+                    DriverListColNo = 0
+                    DriverListI = ClassNo
+                    e.HasMorePages = True
+                    Exit Sub
+                End If
+            End If
             e.Graphics.DrawString("Class " & DriverListRaceNum.ToString & "   " & cls.Rows(ClassNo).Item("class_name").ToString & _
                                 "  (" & tdr.Rows.Count.ToString & ")", pfont3, Brushes.Black, RecordX + DriverListColNo * ColWidth, RecordY + DriverListLineNo * pfont4.Height - 8)
             DriverListLineNo += 1

@@ -218,15 +218,10 @@ Public Class EventSetupTests
         Assert.Equal(1L, Rows("select qf_heat_count from m_class where event_id = " & ev.EventID)(0)(0))
     End Sub
 
-    <Fact>
-    Public Sub EntryListGoesOnAsManyPagesAsItNeeds()
-        Dim ev As CEvent = NewEvent("Job9 Cup", New CRaceClass With {.ClassName = "Touring"})
-        For n As Integer = 1 To 120
-            NewDriver(ev, 1, (9900000 + n).ToString, "Driver " & n.ToString("000"))
-        Next
+    ''' <summary>PrintDocumentDriver's page handler, page after page as the printer asks for them.</summary>
+    Private Shared Function EntryListPages(ev As CEvent) As Integer
         Race.My.MyProject.Forms.FormMain.mEvent.FindByID(ev.EventID)
         Dim f As New FormEvent
-        ' PrintDocumentDriver's page handler, page after page as the printer asks for them
         Dim pages As Integer = 0
         Using sheet As New Bitmap(827, 1169), g As Graphics = Graphics.FromImage(sheet)
             Dim page As PrintPageEventArgs
@@ -236,8 +231,25 @@ Public Class EventSetupTests
                 pages += 1
             Loop While page.HasMorePages AndAlso pages < 5
         End Using
+        Return pages
+    End Function
+
+    <Fact>
+    Public Sub EntryListGoesOnAsManyPagesAsItNeeds()
+        Dim ev As CEvent = NewEvent("Job9 Cup", New CRaceClass With {.ClassName = "Touring"})
+        For n As Integer = 1 To 120
+            NewDriver(ev, 1, (9900000 + n).ToString, "Driver " & n.ToString("000"))
+        Next
         ' Two columns of 55 rows a page: the class heading and 120 drivers fill two pages
-        Assert.Equal(2, pages)
+        Assert.Equal(2, EntryListPages(ev))
+
+        ' 54 drivers fill the first column under their heading; the next class heading starts the
+        ' second column with its drivers, so the last of its 55 goes onto a second page
+        ev = NewEvent("Job9 Cup 2", New CRaceClass With {.ClassName = "Touring"}, New CRaceClass With {.ClassName = "Buggy"})
+        For n As Integer = 1 To 109
+            NewDriver(ev, If(n <= 54, 1, 2), (9800000 + n).ToString, "Driver " & n.ToString("000"))
+        Next
+        Assert.Equal(2, EntryListPages(ev))
     End Sub
 
 End Class
