@@ -578,7 +578,8 @@ Partial Public Class FormEvent
                 'フル組本戦回数設定
                 heatSize = tableClass.Rows(i)("final_heat_max_size")
                 'レース数
-                heatNum = Math.Ceiling((driverTbl.Rows.Count - tableClass.Rows(i)("final_heat_max_size_a")) / heatSize) + 1
+                ' A class that fits in the main heat gets that one heat.
+                heatNum = Math.Max(Math.Ceiling((driverTbl.Rows.Count - tableClass.Rows(i)("final_heat_max_size_a")) / heatSize), 0) + 1
                 COMMAND = FormMain.con.CreateCommand
                 'DBへヒート数を更新
                 COMMAND.CommandText = "update m_class set final_heat_count = @final_heat_count where event_id = @event_id and id = @id"

@@ -167,7 +167,7 @@ Public Class EventSetupTests
         Dim other As CEvent = NewEvent("Job7 other", New CRaceClass With {.ClassName = "Touring"})
         Dim small As New CRaceClass With {.ClassName = "Touring", .CPHeatMaxSize = 2, .QFHeatMaxSize = 2, .QFGridOrder = CRaceClass.GridOrder.BestLap,
                                           .FinalHeatMaxSizeA = 2, .FinalHeatMaxSize = 2}
-        Dim ev As CEvent = NewEvent("Job7 Cup", small, New CRaceClass With {.ClassName = "Buggy"})
+        Dim ev As CEvent = NewEvent("Job7 Cup", small, New CRaceClass With {.ClassName = "Buggy", .FinalHeatMaxSize = 2})
         For n As Integer = 1 To 5
             NewDriver(ev, 1, "777000" & n, "Driver " & n)
             ' CP results (round 0): the later the entry, the faster its best lap
@@ -192,6 +192,8 @@ Public Class EventSetupTests
         Assert.Equal("Heat 1:1,Heat 2:2,Heat 2:1,Heat 3:2,Heat 3:1,Heat 1:1", heats("qf"))
         Assert.Equal("Main A:1,Main A:2,Main B:1,Main B:2,Main C:1,Main A:1", heats("final"))
         Assert.Equal("3,3,3", String.Join(",", Rows("select cp_heat_count, qf_heat_count, final_heat_count from m_class where event_id = " & ev.EventID & " and id = 1")(0).ItemArray))
+        ' One buggy driver in a main heat of 10 (later heats of 2): the one heat Main A
+        Assert.Equal(1L, Rows("select final_heat_count from m_class where event_id = " & ev.EventID & " and id = 2")(0)(0))
         ' The same-named class of the other event keeps its count
         Assert.Equal(1L, Rows("select cp_heat_count from m_class where event_id = " & other.EventID)(0)(0))
     End Sub
