@@ -108,8 +108,8 @@ Partial Public Class FormEvent
             Dim cls As Integer
             Dim fnm As String
 
-            ' A driver class must be selected. With none, SelectedItem is Nothing and ToString
-            ' throws.
+            ' Nothing is imported without a selected driver class.
+            If ComboBoxDriverClass.SelectedIndex = -1 Then Exit Sub
             DialogDriverImp.TextBoxClassName.Text = ComboBoxDriverClass.SelectedItem.ToString
             If DialogDriverImp.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
@@ -230,6 +230,7 @@ Partial Public Class FormEvent
     End Sub
     ''' <summary>クラス情報表示更新</summary>
     Private Sub UpdateClassInfo()
+        If ComboBoxClass.SelectedIndex = -1 Then Exit Sub
         With FormMain.mEvent
             Dim v As String = ComboBoxClass.SelectedItem.ToString
             Dim arr() As String = v.Split(CChar(":"))

@@ -254,4 +254,15 @@ Public Class EventSetupTests
         Assert.Equal(2, EntryListPages(ev))
     End Sub
 
+    <Fact>
+    Public Sub ClassTabAndDriverImportDoNothingWithoutASelectedClass()
+        Race.My.MyProject.Forms.FormMain.mEvent.FindByID(NewEvent("Job3 no class").EventID)
+        Dim f As New FormEvent
+        Run(f, "ButtonDriverImport_Click", Nothing, EventArgs.Empty)
+        ' The class list emptied, as when the first class is deleted
+        f.ComboBoxClass.Items.Add("1: Touring")
+        f.ComboBoxClass.SelectedIndex = 0
+        f.ComboBoxClass.SelectedIndex = -1
+    End Sub
+
 End Class
