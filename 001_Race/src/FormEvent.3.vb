@@ -478,16 +478,13 @@ Partial Public Class FormEvent
 
     End Sub
 
+    ''' <summary>A failed COMMIT is passed on, so the grouping is not reported as done.</summary>
     Private Sub TrCommit()
-        Try
-            'コミットする
-            Dim COMMAND As SQLiteCommand = FormMain.con.CreateCommand
-            COMMAND.CommandText = "COMMIT"
-            COMMAND.ExecuteNonQuery()
-            COMMAND.Dispose()
-
-        Catch ex As Exception
-        End Try
+        'コミットする
+        Dim COMMAND As SQLiteCommand = FormMain.con.CreateCommand
+        COMMAND.CommandText = "COMMIT"
+        COMMAND.ExecuteNonQuery()
+        COMMAND.Dispose()
     End Sub
 
     'フルファイナル組み分け

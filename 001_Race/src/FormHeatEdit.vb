@@ -137,14 +137,12 @@ Public Class FormHeatEdit
         End Try
     End Sub
 
+    ''' <summary>A failed COMMIT is passed on, so OK does not close the form as saved.</summary>
     Private Sub TrCommit(ByVal pConnection As System.Data.SQLite.SQLiteConnection)
-        Try
-            Dim cmd As System.Data.SQLite.SQLiteCommand = pConnection.CreateCommand
-            cmd.CommandText = "COMMIT"
-            cmd.ExecuteNonQuery()
-            cmd.Dispose()
-        Catch ex As Exception
-        End Try
+        Dim cmd As System.Data.SQLite.SQLiteCommand = pConnection.CreateCommand
+        cmd.CommandText = "COMMIT"
+        cmd.ExecuteNonQuery()
+        cmd.Dispose()
 
     End Sub
     Private Function GetClassName(ByVal pEventID As Integer, ByVal pClassID As Integer) As String
@@ -423,13 +421,12 @@ Public Class FormHeatEdit
         'Update m_entry, m_class table
         'Close
 
-        Me.DialogResult = Windows.Forms.DialogResult.OK
-
         ' Entries are saved before the class heat count, because GetHeatMax reads the same
-        ' DriverList.
+        ' DriverList. OK is the result only once both are saved.
         UpdateDriver()
         UpdateClass()
 
+        Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
 
     End Sub
