@@ -435,6 +435,10 @@ Partial Public Class FormEvent
     End Sub
 
     Private Sub ButtonRACGrouping_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRACGrouping.Click
+        ' Asked first, as for CP and QF, so that No leaves the order setting as it was.
+        If MsgBox("Finalの組み分けをしますか？", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
+            Exit Sub
+        End If
 
         'QFがない場合、Finalの順位設定
         If (FormMain.mEvent.QFRaceCount = 0) Then
@@ -446,11 +450,6 @@ Partial Public Class FormEvent
                         SetOrderType(CHeatType.HeatTypeFinal, CRaceClass.GridOrder.Random)
                 End Select
             End If
-        End If
-
-        ' The confirmation is asked even when the order dialog was not shown.
-        If MsgBox("Finalの組み分けをしますか？", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
-            Exit Sub
         End If
 
         Cursor.Current = Cursors.WaitCursor
