@@ -34,6 +34,9 @@ Public Class DialogEventList
 
         'リストクリア
         Me.DataGridViewEventList.Rows.Clear()
+        SelectedID = -1
+        SelectedName = ""
+        CopyFlg = False
 
         Dim i As Integer
 
