@@ -435,6 +435,10 @@ Partial Public Class FormEvent
     End Sub
 
     Private Sub ButtonRACGrouping_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRACGrouping.Click
+        ' Asked first, as for CP and QF, so that No leaves the order setting as it was.
+        If MsgBox("Finalの組み分けをしますか？", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
+            Exit Sub
+        End If
 
         'QFがない場合、Finalの順位設定
         If (FormMain.mEvent.QFRaceCount = 0) Then
@@ -446,11 +450,6 @@ Partial Public Class FormEvent
                         SetOrderType(CHeatType.HeatTypeFinal, CRaceClass.GridOrder.Random)
                 End Select
             End If
-        End If
-
-        ' The confirmation is asked even when the order dialog was not shown.
-        If MsgBox("Finalの組み分けをしますか？", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
-            Exit Sub
         End If
 
         Cursor.Current = Cursors.WaitCursor
@@ -478,16 +477,13 @@ Partial Public Class FormEvent
 
     End Sub
 
+    ''' <summary>A failed COMMIT is passed on, so the grouping is not reported as done.</summary>
     Private Sub TrCommit()
-        Try
-            'コミットする
-            Dim COMMAND As SQLiteCommand = FormMain.con.CreateCommand
-            COMMAND.CommandText = "COMMIT"
-            COMMAND.ExecuteNonQuery()
-            COMMAND.Dispose()
-
-        Catch ex As Exception
-        End Try
+        'コミットする
+        Dim COMMAND As SQLiteCommand = FormMain.con.CreateCommand
+        COMMAND.CommandText = "COMMIT"
+        COMMAND.ExecuteNonQuery()
+        COMMAND.Dispose()
     End Sub
 
     'フルファイナル組み分け
@@ -578,7 +574,8 @@ Partial Public Class FormEvent
                 'フル組本戦回数設定
                 heatSize = tableClass.Rows(i)("final_heat_max_size")
                 'レース数
-                heatNum = Math.Ceiling((driverTbl.Rows.Count - tableClass.Rows(i)("final_heat_max_size_a")) / heatSize) + 1
+                ' A class that fits in the main heat gets that one heat.
+                heatNum = Math.Max(Math.Ceiling((driverTbl.Rows.Count - tableClass.Rows(i)("final_heat_max_size_a")) / heatSize), 0) + 1
                 COMMAND = FormMain.con.CreateCommand
                 'DBへヒート数を更新
                 COMMAND.CommandText = "update m_class set final_heat_count = @final_heat_count where event_id = @event_id and id = @id"

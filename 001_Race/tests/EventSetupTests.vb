@@ -167,7 +167,7 @@ Public Class EventSetupTests
         Dim other As CEvent = NewEvent("Job7 other", New CRaceClass With {.ClassName = "Touring"})
         Dim small As New CRaceClass With {.ClassName = "Touring", .CPHeatMaxSize = 2, .QFHeatMaxSize = 2, .QFGridOrder = CRaceClass.GridOrder.BestLap,
                                           .FinalHeatMaxSizeA = 2, .FinalHeatMaxSize = 2}
-        Dim ev As CEvent = NewEvent("Job7 Cup", small, New CRaceClass With {.ClassName = "Buggy"})
+        Dim ev As CEvent = NewEvent("Job7 Cup", small, New CRaceClass With {.ClassName = "Buggy", .FinalHeatMaxSize = 2})
         For n As Integer = 1 To 5
             NewDriver(ev, 1, "777000" & n, "Driver " & n)
             ' CP results (round 0): the later the entry, the faster its best lap
@@ -192,6 +192,8 @@ Public Class EventSetupTests
         Assert.Equal("Heat 1:1,Heat 2:2,Heat 2:1,Heat 3:2,Heat 3:1,Heat 1:1", heats("qf"))
         Assert.Equal("Main A:1,Main A:2,Main B:1,Main B:2,Main C:1,Main A:1", heats("final"))
         Assert.Equal("3,3,3", String.Join(",", Rows("select cp_heat_count, qf_heat_count, final_heat_count from m_class where event_id = " & ev.EventID & " and id = 1")(0).ItemArray))
+        ' One buggy driver in a main heat of 10 (later heats of 2): the one heat Main A
+        Assert.Equal(1L, Rows("select final_heat_count from m_class where event_id = " & ev.EventID & " and id = 2")(0)(0))
         ' The same-named class of the other event keeps its count
         Assert.Equal(1L, Rows("select cp_heat_count from m_class where event_id = " & other.EventID)(0)(0))
     End Sub
@@ -218,15 +220,10 @@ Public Class EventSetupTests
         Assert.Equal(1L, Rows("select qf_heat_count from m_class where event_id = " & ev.EventID)(0)(0))
     End Sub
 
-    <Fact>
-    Public Sub EntryListGoesOnAsManyPagesAsItNeeds()
-        Dim ev As CEvent = NewEvent("Job9 Cup", New CRaceClass With {.ClassName = "Touring"})
-        For n As Integer = 1 To 120
-            NewDriver(ev, 1, (9900000 + n).ToString, "Driver " & n.ToString("000"))
-        Next
+    ''' <summary>PrintDocumentDriver's page handler, page after page as the printer asks for them.</summary>
+    Private Shared Function EntryListPages(ev As CEvent) As Integer
         Race.My.MyProject.Forms.FormMain.mEvent.FindByID(ev.EventID)
         Dim f As New FormEvent
-        ' PrintDocumentDriver's page handler, page after page as the printer asks for them
         Dim pages As Integer = 0
         Using sheet As New Bitmap(827, 1169), g As Graphics = Graphics.FromImage(sheet)
             Dim page As PrintPageEventArgs
@@ -236,8 +233,36 @@ Public Class EventSetupTests
                 pages += 1
             Loop While page.HasMorePages AndAlso pages < 5
         End Using
+        Return pages
+    End Function
+
+    <Fact>
+    Public Sub EntryListGoesOnAsManyPagesAsItNeeds()
+        Dim ev As CEvent = NewEvent("Job9 Cup", New CRaceClass With {.ClassName = "Touring"})
+        For n As Integer = 1 To 120
+            NewDriver(ev, 1, (9900000 + n).ToString, "Driver " & n.ToString("000"))
+        Next
         ' Two columns of 55 rows a page: the class heading and 120 drivers fill two pages
-        Assert.Equal(2, pages)
+        Assert.Equal(2, EntryListPages(ev))
+
+        ' 54 drivers fill the first column under their heading; the next class heading starts the
+        ' second column with its drivers, so the last of its 55 goes onto a second page
+        ev = NewEvent("Job9 Cup 2", New CRaceClass With {.ClassName = "Touring"}, New CRaceClass With {.ClassName = "Buggy"})
+        For n As Integer = 1 To 109
+            NewDriver(ev, If(n <= 54, 1, 2), (9800000 + n).ToString, "Driver " & n.ToString("000"))
+        Next
+        Assert.Equal(2, EntryListPages(ev))
+    End Sub
+
+    <Fact>
+    Public Sub ClassTabAndDriverImportDoNothingWithoutASelectedClass()
+        Race.My.MyProject.Forms.FormMain.mEvent.FindByID(NewEvent("Job3 no class").EventID)
+        Dim f As New FormEvent
+        Run(f, "ButtonDriverImport_Click", Nothing, EventArgs.Empty)
+        ' The class list emptied, as when the first class is deleted
+        f.ComboBoxClass.Items.Add("1: Touring")
+        f.ComboBoxClass.SelectedIndex = 0
+        f.ComboBoxClass.SelectedIndex = -1
     End Sub
 
 End Class
