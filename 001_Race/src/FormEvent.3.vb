@@ -479,11 +479,16 @@ Partial Public Class FormEvent
 
     ''' <summary>A failed COMMIT is passed on, so the grouping is not reported as done.</summary>
     Private Sub TrCommit()
-        'コミットする
-        Dim COMMAND As SQLiteCommand = FormMain.con.CreateCommand
-        COMMAND.CommandText = "COMMIT"
-        COMMAND.ExecuteNonQuery()
-        COMMAND.Dispose()
+        Try
+            'コミットする
+            Dim COMMAND As SQLiteCommand = FormMain.con.CreateCommand
+            COMMAND.CommandText = "COMMIT"
+            COMMAND.ExecuteNonQuery()
+            COMMAND.Dispose()
+
+        Catch ex As Exception
+            Throw
+        End Try
     End Sub
 
     'フルファイナル組み分け

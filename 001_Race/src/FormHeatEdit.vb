@@ -139,10 +139,14 @@ Public Class FormHeatEdit
 
     ''' <summary>A failed COMMIT is passed on, so OK does not close the form as saved.</summary>
     Private Sub TrCommit(ByVal pConnection As System.Data.SQLite.SQLiteConnection)
-        Dim cmd As System.Data.SQLite.SQLiteCommand = pConnection.CreateCommand
-        cmd.CommandText = "COMMIT"
-        cmd.ExecuteNonQuery()
-        cmd.Dispose()
+        Try
+            Dim cmd As System.Data.SQLite.SQLiteCommand = pConnection.CreateCommand
+            cmd.CommandText = "COMMIT"
+            cmd.ExecuteNonQuery()
+            cmd.Dispose()
+        Catch ex As Exception
+            Throw
+        End Try
 
     End Sub
     Private Function GetClassName(ByVal pEventID As Integer, ByVal pClassID As Integer) As String
