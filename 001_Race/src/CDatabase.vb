@@ -756,9 +756,9 @@ Public Class CDatabase
         TrStart()
 
         Command = Connection.CreateCommand
-        ' The filter has class, round, round number and heat but not event_id, so matching rows of
-        ' every event are deleted.
-        Command.CommandText = "delete from session_h where class_id =" & pRaceIdent.ClassID.ToString & _
+        ' Only this event's headers for the class, round, round number and heat are deleted.
+        Command.CommandText = "delete from session_h where event_id =" & pRaceIdent.EventID.ToString & _
+                                " and class_id =" & pRaceIdent.ClassID.ToString & _
                                 " and round_cd =" & CType(pRaceIdent.RoundCD, Integer).ToString & _
                                 " and round_num =" & pRaceIdent.RoundNum.ToString & _
                                 " and heat =@heat"

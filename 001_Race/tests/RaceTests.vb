@@ -54,6 +54,22 @@ Public Class RaceTests
     End Sub
 
     <Fact>
+    Public Sub RestartDeletesThisEventsRunOfTheHeatOnly()
+        Dim a As CEvent = NewEvent(CDecoder.RaceModeType.LAP, 3, New CEvent(FormMain.con))
+        Dim b As CEvent = NewEvent(CDecoder.RaceModeType.LAP, 3, New CEvent(FormMain.con))
+        For Each ev As CEvent In {a, b}
+            ev.RaceIdentifySetFromCombo(0, 0, 0)
+            FormMain.mDecoder.RaceStart(ev)
+            Pass(ev, "7100001", 10000)
+            FormMain.mDecoder.RaceStop()
+        Next
+        ' ButtonStart on b's heat again, with its data deleted
+        FormMain.mDecoder.mDB.DeleteHeaderData(b.RaceIdentify)
+        Assert.False(FormMain.mDecoder.mDB.IsRestart(b.RaceIdentify))
+        Assert.True(FormMain.mDecoder.mDB.IsRestart(a.RaceIdentify))
+    End Sub
+
+    <Fact>
     Public Sub StandingsListTheCarsByLapsAndTimeWithGaps()
         Dim f As FormMain = Global.Race.My.MyProject.Forms.FormMain
         NewEvent(CDecoder.RaceModeType.Endurance, 5, f.mEvent)
