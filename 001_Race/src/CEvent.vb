@@ -391,7 +391,7 @@ Public Class CEvent
         FinalRaceCount = 0
         CmbRoundList.Clear()
         CmbClassList.Clear()
-        CmbRoundList.Clear()
+        CmbHeatList.Clear()
         ClassList.Clear()
 
     End Sub
@@ -425,7 +425,8 @@ Public Class CEvent
     End Sub
     ''' <summary>
     ''' Fills RaceIdentify and the current race settings from the three combo indexes. An index of
-    ''' -1 means nothing is selected.
+    ''' -1 means nothing is selected; with no round, the round fields keep their values and a chosen
+    ''' class gets no heats.
     ''' </summary>
     Public Sub RaceIdentifySetFromCombo(ByVal pRoundIndex As Integer, _
                                         ByVal pClassIndex As Integer, _
@@ -438,7 +439,7 @@ Public Class CEvent
             ' The two-letter prefix must match the labels SetCmbList builds ("CP ", "QF ", "Final
             ' "). ComboIndexToRoundCdAndNum and ComboIndexToRaceType parse the same labels, so a
             ' label change must be made in all three places.
-            Select Case CmbRoundList(pRoundIndex).Substring(0, 2)
+            Select Case If(pRoundIndex > -1, CmbRoundList(pRoundIndex).Substring(0, 2), "")
                 Case "CP"   'CP
                     .RoundCD = CDecoder.RoundCdType.rcCP
                     .RoundNum = CmbRoundList(pRoundIndex).Substring(3)
@@ -470,7 +471,7 @@ Public Class CEvent
             If pClassIndex > -1 And ClassList.Count > 0 Then
                 Dim nHeatCount As Integer = 0
 
-                Select Case CmbRoundList(pRoundIndex).Substring(0, 2)
+                Select Case If(pRoundIndex > -1, CmbRoundList(pRoundIndex).Substring(0, 2), "")
                     Case "CP"   'CP
                         nHeatCount = ClassList(pClassIndex).CPHeatCount
                     Case "QF"   'QF
@@ -492,13 +493,14 @@ Public Class CEvent
                 Next
             End If
 
-            ' An index past the end of the new heat list falls back to the first heat. This can
-            ' happen after switching to a class with fewer heats.
+            ' An index past the end of the new heat list falls back to the first heat, and so does
+            ' the race number below. This can happen after switching to a class with fewer heats.
             If pHeatIndex > -1 And CmbHeatList.Count > 0 Then
                 If CmbHeatList.Count > pHeatIndex Then
                     .HeatName = CmbHeatList(pHeatIndex)
                 Else
                     .HeatName = CmbHeatList(0)
+                    pHeatIndex = 0
                 End If
             Else
                 .HeatName = ""

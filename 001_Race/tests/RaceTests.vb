@@ -54,6 +54,20 @@ Public Class RaceTests
     End Sub
 
     <Fact>
+    Public Sub ChosenHeatFallsBackWithItsRaceNumberAndNoRoundIsNoSelection()
+        Dim ev As CEvent = NewEvent(CDecoder.RaceModeType.LAP, 3, New CEvent(FormMain.con))
+        Call New CRaceClass With {.ID = 2, .EventId = ev.EventID, .CPHeatCount = 3}.Write(FormMain.con)
+        ev.FindByID(ev.EventID)
+        ev.RaceIdentifySetFromCombo(0, 1, 2)
+        Assert.Equal("Heat 3 4", ev.RaceIdentify.HeatName & " " & ev.RaceNum)
+        ' Back to class 1, which has one heat: heat and race number both fall back to its first
+        ev.RaceIdentifySetFromCombo(0, 0, 2)
+        Assert.Equal("Heat 1 1", ev.RaceIdentify.HeatName & " " & ev.RaceNum)
+        ev.RaceIdentifySetFromCombo(-1, 1, 0)
+        Assert.Equal(2, ev.RaceIdentify.ClassID)
+    End Sub
+
+    <Fact>
     Public Sub RestartDeletesThisEventsRunOfTheHeatOnly()
         Dim a As CEvent = NewEvent(CDecoder.RaceModeType.LAP, 3, New CEvent(FormMain.con))
         Dim b As CEvent = NewEvent(CDecoder.RaceModeType.LAP, 3, New CEvent(FormMain.con))
