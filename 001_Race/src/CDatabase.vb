@@ -1388,7 +1388,7 @@ Public Class CDatabase
         dtAdapter.Dispose()
 
         ' if tpn with heat exist
-        If dt.Rows.Count = 1 Then
+        If dt.Rows.Count > 0 Then
             IsExistTPN = True
         End If
 

@@ -100,6 +100,8 @@ Public Class CSessionEdit
       _lapTime = 0
       _errFlg = 0
     End If
+    DataReader.Close()
+    Command.Dispose()
 
   End Sub
 
@@ -136,9 +138,10 @@ Public Class CSessionEdit
     GetCont3(sessionID, ContBest, ContBestAt)
 
     Command = Connection.CreateCommand
-    ' Laps is the unflagged row count minus one, so 11 rows give 10 laps. A lap_time of 0 is
-    ' ignored for the best lap. This aggregate always returns exactly one row.
-    Command.CommandText = "select count(*) - 1 laps, min(case when lap_time = 0 then null else lap_time end) best_lap, max(session_time) as session_time from session_d where error_flg=0 and session_id = " + _sessionID.ToString
+    ' Laps is the unflagged row count minus one, so 11 rows give 10 laps; with every row flagged,
+    ' laps and session time are 0. A lap_time of 0 is ignored for the best lap. This aggregate
+    ' always returns exactly one row.
+    Command.CommandText = "select max(count(*) - 1, 0) laps, min(case when lap_time = 0 then null else lap_time end) best_lap, ifnull(max(session_time), 0) as session_time from session_d where error_flg=0 and session_id = " + _sessionID.ToString
     DataReader = Command.ExecuteReader
     DataReader.Read()
     Command.Dispose()
@@ -158,6 +161,7 @@ Public Class CSessionEdit
         AvgLap = 999999
       Else
         BestLap = DataReader("best_lap")
+        DataReader.Close()
         Command = Connection.CreateCommand
         ' When laps tie for best, the first row returned sets BestLapAt.
         Command.CommandText = "select lap from session_d where error_flg=0 and session_id = " + _sessionID.ToString + " and lap_time = " + BestLap.ToString
@@ -168,6 +172,7 @@ Public Class CSessionEdit
         ' The average is session time over laps, truncated: 605000 / 10 = 60500.
         AvgLap = Math.Truncate(SessionTime / Laps)
       End If
+      DataReader.Close()
 
       Command = Connection.CreateCommand
       Command.CommandText = "update session_h set laps = " + Laps.ToString _

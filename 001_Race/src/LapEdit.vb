@@ -73,6 +73,8 @@ Public Class LapEdit
       _lapTime = 0
       _errFlg = 0
     End If
+    DataReader.Close()
+    Command.Dispose()
 
   End Sub
 
@@ -104,9 +106,10 @@ Public Class LapEdit
     GetCont3(sessionID, ContBest, ContBestAt)
 
     Command = _connection.CreateCommand
-    ' Laps is unflagged rows minus one, so 11 rows give 10. Zero lap times are ignored for the
-    ' best lap. The aggregate always returns one row.
-    Command.CommandText = "select count(*) - 1 laps, min(case when lap_time = 0 then null else lap_time end) best_lap, max(session_time) as session_time from session_d where error_flg=0 and session_id = " + _sessionID.ToString
+    ' Laps is unflagged rows minus one, so 11 rows give 10; with every row flagged, laps and
+    ' session time are 0. Zero lap times are ignored for the best lap. The aggregate always
+    ' returns one row.
+    Command.CommandText = "select max(count(*) - 1, 0) laps, min(case when lap_time = 0 then null else lap_time end) best_lap, ifnull(max(session_time), 0) as session_time from session_d where error_flg=0 and session_id = " + _sessionID.ToString
     DataReader = Command.ExecuteReader
     DataReader.Read()
     Command.Dispose()
@@ -126,6 +129,7 @@ Public Class LapEdit
         AvgLap = 999999
       Else
         BestLap = DataReader("best_lap")
+        DataReader.Close()
         ' On a tie for best lap, the first matching row is used.
         Command = _connection.CreateCommand
         Command.CommandText = "select lap from session_d where error_flg=0 and session_id = " + _sessionID.ToString + " and lap_time = " + BestLap.ToString
@@ -136,6 +140,7 @@ Public Class LapEdit
         ' 605000 / 10 gives an average of 60500.
         AvgLap = Math.Truncate(SessionTime / Laps)
       End If
+      DataReader.Close()
 
       Command = _connection.CreateCommand
       Command.CommandText = "update session_h set laps = " + Laps.ToString _

@@ -143,4 +143,22 @@ Public Class ResultsTests
         Assert.Equal(10.8, CDbl(check.DataTableSession.Rows(0)("BestLap")))
     End Sub
 
+    <Fact>
+    Public Sub SessionWithEveryLapDeletedIsEmptyAndATransponderOfAnotherClassIsInUse()
+        Dim s As Integer = Run("A", 1, 11000)
+        Dim edit As New CSessionEdit(FormMain.con)
+        For lap As Integer = 1 To 0 Step -1
+            edit.getLapData(s, lap)
+            edit.DeleteLap()
+        Next
+        Dim check As New CLapCheck(FormMain.con)
+        check.SelectSessionByTPN(New CRaceIdentify With {.EventID = ev}, 1, Tp("A"))
+        Assert.Equal("0 (0)", CStr(check.DataTableSession.Rows(0)("Laps")))
+
+        ' FormTpnEdit's new number: B's transponder, entered in a second class too, is refused
+        Dim d As New CRaceDriver With {.EventID = ev, .ClassID = 2, .TpNo = Tp("B"), .DriverName = "B"}
+        d.Write(FormMain.con)
+        Assert.True(db.IsExistTPN(Tp("B"), New CRaceIdentify With {.EventID = ev}))
+    End Sub
+
 End Class
