@@ -856,6 +856,8 @@ Public Class CDatabase
             pDriverName = pTPN
             pHide = False
         End If
+        DataReader.Close()
+        Command.Dispose()
 
     End Sub
 
@@ -905,6 +907,8 @@ Public Class CDatabase
         Else
             pDriverName = pTPN
         End If
+        DataReader.Close()
+        Command.Dispose()
 
     End Sub
 
@@ -991,6 +995,8 @@ Public Class CDatabase
                     ' 14.237.
                     dtAdapter = New SQLiteDataAdapter(sql, _connection)
                     dtAdapter.Fill(dt)
+                    ' A session with no header row gives only the closing blank line.
+                    If dt.Rows.Count = 0 Then Exit Select
 
                     aveLap = ""
                     ' AveLap stays empty when the column is null.

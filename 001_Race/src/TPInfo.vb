@@ -85,6 +85,8 @@ Public Class TPInfo
       _HideData = 0
       noRecord = True
     End If
+    DataReader.Close()
+    Command.Dispose()
   End Sub
 
   ' メンバーのデータを保存する

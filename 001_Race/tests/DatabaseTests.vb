@@ -30,4 +30,31 @@ Public Class DatabaseTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PracticeDatabaseGivesAnEmptyHeaderForAMissingSessionAndVacuumsAfterAnImport()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "lap-db-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Dim old As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = dir
+        Try
+            Dim db As New CDatabase(FormMain.AppModeType.Practice)
+            db.OpenDB()
+            Assert.Equal(vbCrLf, db.GetLapHeader(12345))
+
+            File.WriteAllText("tp.txt", "1234567" & vbTab & "Touring" & vbTab & "Taro" & vbLf & "1234567" & vbTab & "Touring" & vbTab & "Jiro" & vbLf)
+            Dim tp As New TPInfo(db.Connection)
+            Assert.True(tp.Import("tp.txt"))
+            tp.getTPinfo("1234567")
+            Assert.Equal("Jiro", tp.DriverName)
+            ' Closing the file vacuums it, which fails while a read is left open.
+            Using cmd As SQLiteCommand = db.Connection.CreateCommand()
+                cmd.CommandText = "VACUUM"
+                cmd.ExecuteNonQuery()
+            End Using
+            db.CloseDB()
+        Finally
+            Environment.CurrentDirectory = old
+        End Try
+    End Sub
+
 End Class
