@@ -101,7 +101,24 @@ Public Class CRaceClass
 
             vCommand.Dispose()
         Catch ex As Exception
-            
+            ' A failed commit is rolled back and reported to the caller, not taken as saved.
+            TrRollback(pConnection)
+            Throw
+        End Try
+    End Sub
+
+    Private Sub TrRollback(pConnection As SQLiteConnection)
+
+        Try
+            Dim vCommand As SQLiteCommand = pConnection.CreateCommand
+
+            vCommand.CommandText = "ROLLBACK"
+
+            vCommand.ExecuteNonQuery()
+
+            vCommand.Dispose()
+        Catch ex As Exception
+
         End Try
     End Sub
 
@@ -122,7 +139,13 @@ Public Class CRaceClass
             " " & CInt(FinalGridOrder).ToString & ", " & FinalPointNumber.ToString & ")"
         ' The class name is bound as a parameter, so quotes in a name cannot end the SQL string.
         vCommand.Parameters.AddWithValue("@class_name", ClassName)
-        vCommand.ExecuteNonQuery
+        Try
+            vCommand.ExecuteNonQuery
+        Catch ex As Exception
+            ' A failed insert ends the transaction it started before the error goes on.
+            TrRollback(pConnection)
+            Throw
+        End Try
 
         vCommand.Dispose
 

@@ -86,6 +86,9 @@ Public Class EventSetupTests
         dlg.ComboBoxQf2FinalVPoint.SelectedIndex = 1        ' of the best 2 rounds
         Run(dlg, "OK_Button_Click", Nothing, EventArgs.Empty)
         c.Write(Con())
+        ' The same id again is refused, and the transaction it began does not stay open
+        Assert.ThrowsAny(Of SQLiteException)(Sub() c.Write(Con()))
+        Assert.True(Con().AutoCommit)
 
         ev.FindByID(ev.EventID)
         Dim saved As CRaceClass = ev.ClassList.Single()
