@@ -325,6 +325,8 @@ Public Class CRaceDriver
 
 
             Catch ex As Exception
+                ' A line the parser cannot read ends the import; the rows before it stay.
+                MsgBox(ex.Message)
             End Try
 
         End Using
