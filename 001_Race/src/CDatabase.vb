@@ -756,9 +756,9 @@ Public Class CDatabase
         TrStart()
 
         Command = Connection.CreateCommand
-        ' The filter has class, round, round number and heat but not event_id, so matching rows of
-        ' every event are deleted.
-        Command.CommandText = "delete from session_h where class_id =" & pRaceIdent.ClassID.ToString & _
+        ' Only this event's headers for the class, round, round number and heat are deleted.
+        Command.CommandText = "delete from session_h where event_id =" & pRaceIdent.EventID.ToString & _
+                                " and class_id =" & pRaceIdent.ClassID.ToString & _
                                 " and round_cd =" & CType(pRaceIdent.RoundCD, Integer).ToString & _
                                 " and round_num =" & pRaceIdent.RoundNum.ToString & _
                                 " and heat =@heat"
@@ -856,6 +856,8 @@ Public Class CDatabase
             pDriverName = pTPN
             pHide = False
         End If
+        DataReader.Close()
+        Command.Dispose()
 
     End Sub
 
@@ -905,6 +907,8 @@ Public Class CDatabase
         Else
             pDriverName = pTPN
         End If
+        DataReader.Close()
+        Command.Dispose()
 
     End Sub
 
@@ -991,6 +995,8 @@ Public Class CDatabase
                     ' 14.237.
                     dtAdapter = New SQLiteDataAdapter(sql, _connection)
                     dtAdapter.Fill(dt)
+                    ' A session with no header row gives only the closing blank line.
+                    If dt.Rows.Count = 0 Then Exit Select
 
                     aveLap = ""
                     ' AveLap stays empty when the column is null.
@@ -1388,7 +1394,7 @@ Public Class CDatabase
         dtAdapter.Dispose()
 
         ' if tpn with heat exist
-        If dt.Rows.Count = 1 Then
+        If dt.Rows.Count > 0 Then
             IsExistTPN = True
         End If
 
