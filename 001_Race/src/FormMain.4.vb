@@ -217,10 +217,14 @@ Partial Public Class FormMain
                     Case "Cont. 3Lap Best"
                         dataTableMain.Rows(cnt)("NPosB") = GetNewPosCont3(dataTableMain.Rows(cnt)("Cont3")).ToString
                     Case Else
-                        ' When FRunTime is NULL, NPosB keeps the empty string from the SQL.
+                        ' When FRunTime is NULL (an ave_lap of 0 gives no projection), the actual
+                        ' Laps and Race Time are used, as for a car that is not running.
                         If Not IsDBNull(dataTableMain.Rows(cnt)("FRunTime")) Then
                             dataTableMain.Rows(cnt)("NPosB") = GetNewPosBestTime(dataTableMain.Rows(cnt)("FLaps"), _
                                                                                  dataTableMain.Rows(cnt)("FRunTime")).ToString
+                        Else
+                            dataTableMain.Rows(cnt)("NPosB") = GetNewPosBestTime(dataTableMain.Rows(cnt)("Laps"), _
+                                                                                 dataTableMain.Rows(cnt)("Race Time")).ToString
                         End If
                 End Select
 
@@ -614,7 +618,7 @@ Partial Public Class FormMain
             'Pass Timeが0.5以下の速い奴のカーソルを青にする
             For cnt = 0 To DataGridViewMain.Rows.Count - 1
                 For Pos = 0 To cnt - 1
-                    If Not (IsDate(dataTableMain.Rows(Pos)("pass_time"))) And Not (IsDBNull(dataTableMain.Rows(cnt)("pass_time"))) Then
+                    If Not (IsDBNull(dataTableMain.Rows(Pos)("pass_time"))) And Not (IsDBNull(dataTableMain.Rows(cnt)("pass_time"))) Then
                         ' pass_time is the last crossing in seconds since midnight: start
                         ' hour*3600 + minute*60 + seconds + the 4-character fraction/1000 +
                         ' session_time/1000. Start "...10:02:03.500" plus 61000 gives 36184.5,

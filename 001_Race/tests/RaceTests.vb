@@ -80,4 +80,36 @@ Public Class RaceTests
         Assert.Equal({"8000001", "8000002", "8000003"}, File.ReadAllLines("timingBoard.txt").Skip(1).Select(Function(l) l.Split(vbTab)(1)).ToArray())
     End Sub
 
+    ''' <summary>
+    ''' A running car with an ave_lap of 0 has no projected time, and the leader's session has no
+    ''' start time, so no pass_time: the refresh still ranks every car and writes the board file.
+    ''' </summary>
+    <Fact>
+    Public Sub StandingsRefreshGoesOnForACarWithoutProjectionOrPassTime()
+        Dim f As FormMain = Global.Race.My.MyProject.Forms.FormMain
+        NewEvent(CDecoder.RaceModeType.Endurance, 5, f.mEvent)
+        GetType(FormMain).GetMethod("UpdateRaceSelectComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        FormMain.mDecoder.RaceStart(f.mEvent)
+        Try
+            For Each p In {({"8000001", 1000}), ({"8000002", 2000}), ({"8000003", 3000}), ({"8000001", 13000}),
+                           ({"8000002", 14500}), ({"8000003", 16000}), ({"8000001", 25000}), ({"8000002", 27000})}
+                Pass(f.mEvent, p(0), p(1))
+            Next
+            Using cmd As SQLiteCommand = FormMain.con.CreateCommand()
+                cmd.CommandText = "update session_h set ave_lap = case tp_no when '8000003' then 0 else ave_lap end, " &
+                                  "session_start_time = case tp_no when '8000001' then null else session_start_time end where event_id = " & f.mEvent.EventID
+                cmd.ExecuteNonQuery()
+            End Using
+            File.Delete("timingBoard.txt")
+            GetType(FormMain).GetMethod("UpdateViewMain", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        Finally
+            FormMain.mDecoder.RaceStop()
+        End Try
+
+        Dim rows = CType(f.DataGridViewMain.DataSource, DataTable).Rows.Cast(Of DataRow).ToArray()
+        Assert.Equal({"8000001", "8000002", "8000003"}, rows.Select(Function(r) r("TPNum").ToString).ToArray())
+        Assert.Equal({"1", "2", "3"}, rows.Select(Function(r) r("NPos").ToString).ToArray())
+        Assert.Equal({"8000001", "8000002", "8000003"}, File.ReadAllLines("timingBoard.txt").Skip(1).Select(Function(l) l.Split(vbTab)(1)).ToArray())
+    End Sub
+
 End Class
