@@ -523,10 +523,10 @@ Partial Public Class FormMain
                 mDecoder.mDB.UpdateSessionHAdjust(.SelectedRows(0).Cells("session_id").Value, _
                                                   CInt(FormSessionEdit.TextBoxLapAdj.Text), _
                                                   CInt(FormSessionEdit.TextBoxRaceTimeAdj.Text))
+                Dim mRoundCD As Integer = CInt(.SelectedRows(0).Cells("round_cd").Value)
                 UpdateDataGridViewLapCheckSession()
                 UpdateDataGridViewLapCheckLap()
                 Dim mClassID As Integer = GetClassIDfromComboText(ComboBoxLapCheckClass.SelectedItem)
-                Dim mRoundCD As Integer = CInt(.SelectedRows(0).Cells("round_cd").Value)
                 SummarizeResult(mEvent.RaceIdentify.EventID, mClassID, mRoundCD)
             End If
         End With
@@ -553,13 +553,13 @@ Partial Public Class FormMain
                     Exit Sub
                 End If
                 mDecoder.mDB.UpdateSessionHDelete(.SelectedRows(0).Cells("session_id").Value, delFlg)
+                Dim mRoundCD As Integer = CInt(.SelectedRows(0).Cells("round_cd").Value)
 
                 UpdateDataGridViewLapCheckSession()
                 UpdateDataGridViewLapCheckLap()
 
                 ' 結果集計
                 Dim mClassID As Integer = GetClassIDfromComboText(ComboBoxLapCheckClass.SelectedItem)
-                Dim mRoundCD As Integer = CInt(.SelectedRows(0).Cells("round_cd").Value)
                 SummarizeResult(mEvent.RaceIdentify.EventID, mClassID, mRoundCD)
             End If
         End With
@@ -596,7 +596,7 @@ Partial Public Class FormMain
             End If
             mDecoder.mDB.ChangeTPN(mCurrentTPN, FormTpnEdit.TextBoxToTPN.Text, _
                                     mEvent.RaceIdentify.EventID, _
-                                    mEvent.RaceIdentify.ClassID)
+                                    GetClassIDfromComboText(ComboBoxLapCheckClass.SelectedItem))
             UpdateDataGridViewLapCheckDriver()
             UpdateDataGridViewLapCheckSession()
             UpdateDataGridViewLapCheckLap()

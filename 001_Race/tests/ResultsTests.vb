@@ -143,4 +143,47 @@ Public Class ResultsTests
         Assert.Equal(10.8, CDbl(check.DataTableSession.Rows(0)("BestLap")))
     End Sub
 
+    ''' <summary>
+    ''' FormMain's lap check with a CP session above a QF one: adjusting and voiding the QF session
+    ''' re-totals the QF round, and a transponder change applies to the class the lap check shows.
+    ''' </summary>
+    <Fact>
+    Public Sub LapCheckMenusActOnTheSelectedSessionsRoundAndTheShownClass()
+        Dim cp As Integer = Run("A", 1, 11000, 11000)
+        Run("A", 1, 10500, 10500)
+        Using cmd As New SQLite.SQLiteCommand("update session_h set round_cd = 0 where session_id = " & cp, FormMain.con)
+            cmd.ExecuteNonQuery()
+        End Using
+        Dim f As FormMain = Global.Race.My.MyProject.Forms.FormMain
+        f.mEvent.RaceIdentify.EventID = ev
+        f.mEvent.RaceIdentify.ClassID = 2
+        f.ComboBoxLapCheckClass.Items.Clear()
+        f.ComboBoxLapCheckClass.Items.Add("1:Touring")
+        f.ComboBoxLapCheckClass.SelectedIndex = 0
+        Dim menu = Sub(name As String) GetType(FormMain).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
+        Dim qfLaps = Function() New SQLite.SQLiteCommand("select best_time_laps from result_best where round_cd = 1 and event_id = " & ev, FormMain.con).ExecuteScalar()
+        ' Each dialog the menus open gets its input and OK: a lap adjustment of 1, a new transponder, OK to the void question.
+        Dim ok As New Timer With {.Interval = 200}
+        AddHandler ok.Tick, Sub()
+                                Global.Race.My.MyProject.Forms.FormSessionEdit.TextBoxLapAdj.Text = "1"
+                                Global.Race.My.MyProject.Forms.FormTpnEdit.TextBoxToTPN.Text = Tp("Z")
+                                Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList().ForEach(Sub(x) x.DialogResult = DialogResult.OK)
+                            End Sub
+        ok.Start()
+        Try
+            f.DataGridViewLapCheckSession.Rows(1).Selected = True
+            menu("ToolStripMenuItemEditSession_Click")
+            Assert.Equal(3L, CLng(qfLaps()))
+            f.DataGridViewLapCheckSession.Rows(1).Selected = True
+            menu("ToolStripMenuItemDeleteSession_Click")
+            Assert.Null(qfLaps())
+
+            f.DataGridViewLapCheckDriver.Rows(0).Selected = True
+            menu("ToolStripMenuItemChangeTPN_Click")
+        Finally
+            ok.Dispose()
+        End Try
+        Assert.Equal(1L, CLng(New SQLite.SQLiteCommand("select count(*) from m_entry where class_id = 1 and tp_no = '" & Tp("Z") & "'", FormMain.con).ExecuteScalar()))
+    End Sub
+
 End Class
