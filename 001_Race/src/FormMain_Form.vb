@@ -304,10 +304,11 @@ Partial Public Class FormMain
         Dim intRoundCnt As Integer
         Dim intVRoundCnt As Integer
 
-        ' Both round combos need a selection. An index of -1 gives 0, and UpdateViewPoint then
-        ' asks for a Total0 column.
+        ' Both round combos need a selection. An index of -1 gives 0, and then nothing is deleted
+        ' or summed, as UpdateViewPoint has no Total0 column to show.
         intRoundCnt = ComboBoxPointRound.SelectedIndex + 1
         intVRoundCnt = ComboBoxPointRoundEffective.SelectedIndex + 1
+        If intRoundCnt = 0 Or intVRoundCnt = 0 Then Exit Sub
         mEvent.ComboIndexToClassId(ComboBoxPointResultTotalClass.SelectedIndex, intClassId)
 
         mResult.PointDeleteResult(mEvent.EventID, intClassId, 1)
@@ -612,10 +613,9 @@ Partial Public Class FormMain
             Next
 
             tmpStr = tmpDataRow("BestTime").ToString()
-            ' This strips a leading zero hour, so "00:01:23.456" prints as "01:23.456". BestTime
-            ' shorter than three characters, including an empty or null value, makes Substring
-            ' throw.
-            If tmpStr.Substring(0, 3) = "00:" Then
+            ' This strips a leading zero hour, so "00:01:23.456" prints as "01:23.456". An empty
+            ' or null BestTime prints as it is.
+            If tmpStr.StartsWith("00:") Then
                 tmpStr = tmpStr.Substring(3)
             End If
             tmpStr = tmpDataRow("Laps").ToString() + "L " +

@@ -106,6 +106,23 @@ Public Class ResultsTests
         Assert.Equal({308, 308, 305}, result.DataTableResultTotalPoint.Rows.Cast(Of DataRow)().Select(Function(x) CInt(x("Total2"))))
     End Sub
 
+    ''' <summary>An event without QF rounds leaves FormMain's round combos unselected: the summary button keeps the points.</summary>
+    <Fact>
+    Public Sub PointSummaryWithoutARoundChosenKeepsThePoints()
+        FirstRoundAndBsSecond()
+        result.PointSummaryResult(ev, 1, 1, 2, 1)
+        Dim f As FormMain = Global.Race.My.MyProject.Forms.FormMain
+        f.mEvent.FindByID(ev)
+        f.mEvent.QFRaceCount = 0
+        f.ComboBoxPointResultTotalClass.Items.Clear()
+        f.ComboBoxPointResultTotalClass.Items.Add(f.mEvent.CmbClassList(0))
+        f.ComboBoxPointResultTotalClass.SelectedIndex = 0
+        Assert.Equal(-1, f.ComboBoxPointRound.SelectedIndex)
+
+        GetType(FormMain).GetMethod("ButtonPointSummary_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
+        Assert.Equal(3L, CLng(New SQLite.SQLiteCommand("select count(*) from result_point where event_id = " & ev, FormMain.con).ExecuteScalar()))
+    End Sub
+
     <Fact>
     Public Sub PointsCountTheTimeAdjustInSecondsAndNothingForADeletedSession()
         Dim a As Integer = Run("A", 1, 11000, 11000, 11000, 11000, 11000)
