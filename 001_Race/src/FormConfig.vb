@@ -44,7 +44,7 @@ Public Class FormConfig
             Exit Sub
         End If
 
-        SaveMysettings()
+        If Not SaveMysettings() Then Exit Sub
         MsgBox(My.Resources.ConfigString2, vbInformation, "Config")
         Me.Close()
     End Sub
@@ -53,8 +53,9 @@ Public Class FormConfig
     ''' <summary>
     ''' save all setting in config file
     ''' </summary>
+    ''' <returns>False when the settings could not be saved</returns>
     ''' <remarks></remarks>
-    Private Sub SaveMysettings()
+    Private Function SaveMysettings() As Boolean
         Try
             ' Saving data in the application settings 
             My.Settings.trackName = TextBoxTrackName.Text
@@ -70,10 +71,12 @@ Public Class FormConfig
 
             ' save all modification
             My.Settings.Save()
+            Return True
         Catch ex As Exception
             MsgBox(My.Resources.ConfigString3, vbInformation, "Config")
+            Return False
         End Try
-    End Sub
+    End Function
 
     ''' <summary>
     ''' close form without saving.
@@ -88,10 +91,10 @@ Public Class FormConfig
     End Sub
 
     ''' <summary>
-    ''' Activated fires every time the dialog regains focus, so switching away and back reloads the
-    ''' saved settings over any edits not yet saved.
+    ''' Load fires each time the dialog is shown, so it opens with the saved settings; edits not yet
+    ''' saved stay when it regains focus, for example after a message box.
     ''' </summary>
-    Private Sub FormConfig_Activated(sender As Object, e As EventArgs) Handles MyBase.Activated
+    Private Sub FormConfig_Activated(sender As Object, e As EventArgs) Handles MyBase.Load
 
         'retrieve all settings
         TextBoxTrackName.Text = My.Settings.trackName

@@ -32,4 +32,38 @@ Public Class StartupTests
         Assert.True(FormMain.mLicense.ChkSID())
     End Sub
 
+    ''' <summary>
+    ''' Config with a min lap that is not a number: after the "could not be saved" message the
+    ''' dialog stays open with the user's edits, to be corrected or cancelled.
+    ''' </summary>
+    <Fact>
+    Public Sub ConfigThatCannotBeSavedStaysOpenWithTheEdits()
+        Dim c As FormConfig = Global.Race.My.MyProject.Forms.FormConfig
+        Dim typed As Boolean = False
+        Dim seen As String = Nothing
+        Dim user As New Timer With {.Interval = 200}
+        AddHandler user.Tick, Sub()
+                                  Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal AndAlso x IsNot c)
+                                  If box IsNot Nothing Then
+                                      box.DialogResult = DialogResult.OK
+                                  ElseIf Not typed Then
+                                      typed = True
+                                      c.TextBoxTrackName.Text = "Test track"
+                                      c.TextBoxMinLap.Text = "abc"
+                                      c.TextBoxMaxLap.Text = "90"
+                                      c.BeginInvoke(New Action(AddressOf c.ButtonOK.PerformClick))
+                                  Else
+                                      seen = c.TextBoxMinLap.Text & " " & c.TextBoxMaxLap.Text
+                                      c.BeginInvoke(New Action(AddressOf c.ButtonCancel.PerformClick))
+                                  End If
+                              End Sub
+        user.Start()
+        Try
+            c.ShowDialog()
+        Finally
+            user.Dispose()
+        End Try
+        Assert.Equal("abc 90", seen)
+    End Sub
+
 End Class
