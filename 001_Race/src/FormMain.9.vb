@@ -44,6 +44,8 @@ Partial Public Class FormMain
             For i = 0 To dataTableMain.Rows.Count - 1
                 If Not IsDBNull(dataTableMain.Rows(i)("Laps")) Then
                     resultText &= dataTableMain.Rows(i)("Laps").ToString & vbTab
+                Else
+                    resultText &= vbTab
                 End If
             Next
             resultText &= vbCrLf
@@ -52,6 +54,8 @@ Partial Public Class FormMain
             For i = 0 To dataTableMain.Rows.Count - 1
                 If Not IsDBNull(dataTableMain.Rows(i)("Race Time")) Then
                     resultText &= dataTableMain.Rows(i)("Race Time").ToString & vbTab
+                Else
+                    resultText &= vbTab
                 End If
             Next
             resultText &= vbCrLf
@@ -60,6 +64,8 @@ Partial Public Class FormMain
             For i = 0 To dataTableMain.Rows.Count - 1
                 If Not IsDBNull(dataTableMain.Rows(i)("Best Lap")) Then
                     resultText &= CType(dataTableMain.Rows(i)("Best Lap"), Double).ToString("0.000") & vbTab
+                Else
+                    resultText &= vbTab
                 End If
             Next
             resultText &= vbCrLf

@@ -80,6 +80,35 @@ Public Class RaceTests
         Assert.Equal({"8000001", "8000002", "8000003"}, File.ReadAllLines("timingBoard.txt").Skip(1).Select(Function(l) l.Split(vbTab)(1)).ToArray())
     End Sub
 
+    ''' <summary>The heat export (csv\event\class\CP1_Heat1.csv) keeps a start-order car that did not run in its own column.</summary>
+    <Fact>
+    Public Sub HeatExportKeepsACarThatDidNotRunInItsColumn()
+        Dim f As FormMain = Global.Race.My.MyProject.Forms.FormMain
+        NewEvent(CDecoder.RaceModeType.Endurance, 5, f.mEvent)
+        For n As Integer = 1 To 2
+            Dim d As New CRaceDriver With {.EventID = f.mEvent.EventID, .ClassID = 1, .TpNo = "800001" & n, .DriverName = "D" & n, .CPHeat = "Heat 1", .CPCarNo = n}
+            d.Write(FormMain.con)
+        Next
+        GetType(FormMain).GetMethod("UpdateRaceSelectComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        FormMain.mDecoder.mDB.WriteCarNo(f.mEvent.RaceIdentify)
+        Global.Race.My.MyProject.Forms.DialogStart.updateList()
+        FormMain.mDecoder.RaceStart(f.mEvent)
+        Try
+            Pass(f.mEvent, "8000011", 1000)
+            Pass(f.mEvent, "8000011", 13000)
+            GetType(FormMain).GetMethod("UpdateViewMain", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        Finally
+            FormMain.mDecoder.RaceStop()
+        End Try
+        GetType(FormMain).GetMethod("ExportTextDataHeat", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+
+        Dim dir As String = Path.Combine(Path.GetDirectoryName(GetType(FormMain).Assembly.Location), "csv", f.mEvent.EventID.ToString("0000"))
+        Dim lines As String() = File.ReadAllLines(Path.Combine(dir, "1", "CP1_Heat1.csv"))
+        Directory.Delete(dir, True)
+        Assert.Equal("Car #" & vbTab & "1" & vbTab & "2" & vbTab, lines(1))
+        Assert.Equal({"Laps" & vbTab & "1" & vbTab & vbTab, "Race Time" & vbTab & "00:00:12.000" & vbTab & vbTab, "Best Lap" & vbTab & "12.000" & vbTab & vbTab}, lines.Skip(4).Take(3))
+    End Sub
+
     ''' <summary>
     ''' A running car with an ave_lap of 0 has no projected time, and the leader's session has no
     ''' start time, so no pass_time: the refresh still ranks every car and writes the board file.
