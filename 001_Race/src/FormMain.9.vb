@@ -209,6 +209,8 @@ Partial Public Class FormMain
 
                 If Not IsDBNull(dataTableBestResult.Rows(ii)("best_time")) Then
                     tmpTime = dataTableBestResult.Rows(ii)("best_time") / 1000
+                Else
+                    tmpTime = 0
                 End If
 
                 ' Falls back to the transponder number when the driver has no name.
