@@ -20,157 +20,165 @@ Partial Public Class FormMain
 
         page += 1
 
-        Dim printFont, strFont As Font
-        Dim strHead As Font
+        Try
+            Dim printFont, strFont As Font
+            Dim strHead As Font
 
-        Dim topMargin As Single
-        Dim bottomMargin As Single
+            Dim topMargin As Single
+            Dim bottomMargin As Single
 
-        Dim leftMargin As Single
-        Dim rightMargin As Single
+            Dim leftMargin As Single
+            Dim rightMargin As Single
 
-        Dim pageHeight As Single
-        Dim pageWidth As Single
+            Dim pageHeight As Single
+            Dim pageWidth As Single
 
-        ' This is the number of result rows per page. The paging test below divides by this same
-        ' value, so both places change together.
-        Dim line As Integer = 50
-        Dim count As Integer = 0
+            ' This is the number of result rows per page. The paging test below divides by this same
+            ' value, so both places change together.
+            Dim line As Integer = 50
+            Dim count As Integer = 0
 
-        leftMargin = e.MarginBounds.Left
-        topMargin = e.MarginBounds.Top
-        rightMargin = e.MarginBounds.Right
-        bottomMargin = e.MarginBounds.Bottom
+            leftMargin = e.MarginBounds.Left
+            topMargin = e.MarginBounds.Top
+            rightMargin = e.MarginBounds.Right
+            bottomMargin = e.MarginBounds.Bottom
 
-        pageWidth = rightMargin - leftMargin
-        pageHeight = bottomMargin - topMargin
+            pageWidth = rightMargin - leftMargin
+            pageHeight = bottomMargin - topMargin
 
-        strHead = New Font("Arial", 18.0F)
-        strFont = New Font("Arial", 8.0F)
-        printFont = New Font("Arial", 10.0F)
+            strHead = New Font("Arial", 18.0F)
+            strFont = New Font("Arial", 8.0F)
+            printFont = New Font("Arial", 10.0F)
 
-        Dim rightAlign As New StringFormat
-        rightAlign.Alignment = StringAlignment.Far
+            Dim rightAlign As New StringFormat
+            rightAlign.Alignment = StringAlignment.Far
 
-        Dim yPos As Integer = CInt(topMargin)
-        e.Graphics.DrawString(mEvent.EventName, strFont, System.Drawing.Brushes.Black, leftMargin, yPos)
+            Dim yPos As Integer = CInt(topMargin)
+            e.Graphics.DrawString(mEvent.EventName, strFont, System.Drawing.Brushes.Black, leftMargin, yPos)
 
 
-        ' The class combo text is expected to hold a colon, and the part after the first colon is
-        ' used as the heading. Text without a colon makes a(1) out of range.
-        Dim a As String() = ComboBoxResultClass.Text.Split(CChar(":"))
+            ' The class combo text is expected to hold a colon, and the part after the first colon is
+            ' used as the heading. Text without a colon makes a(1) out of range.
+            Dim a As String() = ComboBoxResultClass.Text.Split(CChar(":"))
 
-        e.Graphics.DrawString(a(1).Trim + "  -  " + ComboBoxResultRound.Text, strHead, System.Drawing.Brushes.Black, leftMargin, yPos + strFont.Height)
-        Dim hy As Integer = yPos + strFont.Height + strHead.Height + 3
-        e.Graphics.DrawLine(Pens.Black, leftMargin, hy, rightMargin, hy)
-
-        Select Case rty
-            Case CRaceClass.RaceType.BestLap
-                ' The race type label is drawn right aligned just above the heading rule.
-                e.Graphics.DrawString("Best Lap", strFont, Brushes.Black, rightMargin, hy - strFont.Height, rightAlign)
-            Case CRaceClass.RaceType.CBest3Lap
-                e.Graphics.DrawString("Cont3 Lap Best", strFont, Brushes.Black, rightMargin, hy - strFont.Height, rightAlign)
-            Case CRaceClass.RaceType.LapAndTime
-                e.Graphics.DrawString("Lap + Race Time", strFont, Brushes.Black, rightMargin, hy - strFont.Height, rightAlign)
-        End Select
-
-        ' The footer text is drawn at bottomMargin, so it sits below the margin bounds and outside
-        ' the rows area.
-        e.Graphics.DrawLine(Pens.Black, leftMargin, bottomMargin - printFont.Height, rightMargin, bottomMargin - printFont.Height)
-        e.Graphics.DrawString("Printed by " + Me.Text, printFont, Brushes.Black, leftMargin, bottomMargin)
-        e.Graphics.DrawString(Now.ToString, printFont, Brushes.Black, leftMargin + 500, bottomMargin)
-
-        hy = hy + 13
-        e.Graphics.DrawString("Pos", strFont, Brushes.Black, leftMargin, hy)
-        e.Graphics.DrawString("Name", strFont, Brushes.Black, leftMargin + 40, hy)
-        e.Graphics.DrawString("Team / Car Name", strFont, Brushes.Black, leftMargin + 210, hy)
-
-        Select Case rty
-            Case CRaceClass.RaceType.BestLap
-                e.Graphics.DrawString("Best Lap", strFont, Brushes.Black, rightMargin - 64, hy, rightAlign)
-                e.Graphics.DrawString("Diff", strFont, Brushes.Black, rightMargin, hy, rightAlign)
-            Case CRaceClass.RaceType.CBest3Lap
-                e.Graphics.DrawString("Cont 3 Best", strFont, Brushes.Black, rightMargin - 64, hy, rightAlign)
-                e.Graphics.DrawString("Diff", strFont, Brushes.Black, rightMargin, hy, rightAlign)
-            Case CRaceClass.RaceType.LapAndTime
-                e.Graphics.DrawString("Laps", strFont, Brushes.Black, rightMargin - 160, hy, rightAlign)
-                e.Graphics.DrawString("Race Time", strFont, Brushes.Black, rightMargin - 64, hy, rightAlign)
-                e.Graphics.DrawString("Best Lap", strFont, Brushes.Black, rightMargin, hy, rightAlign)
-        End Select
-
-        Dim y As Integer = hy + strFont.Height
-        count = 0
-
-        ' racePos is Static, so each PrintPage call resumes at the first row the previous page did
-        ' not print.
-        For i As Integer = racePos To mResult.DataTableResult.Rows.Count - 1
-
-            count += 1
-            ' The 51st pass stops the loop without drawing, so a page holds at most 50 rows and
-            ' racePos keeps that row for the next page.
-            If count > line Then
-                racePos = i
-                Exit For
-            End If
-
-            ' Pos is right aligned at leftMargin + 25, so positions of different widths end on the
-            ' same edge. count starts at 1, which leaves one printFont line between the column
-            ' headers and the first row.
-            e.Graphics.DrawString(mResult.DataTableResult.Rows(i).Item("Pos").ToString, printFont, Brushes.Black, leftMargin + 25, y + count * printFont.Height, rightAlign)
-
-            Dim name As String = ""
-            ' A driver with no entry in m_entry comes back from the left join as DBNull, whose
-            ' ToString is "". In that case the transponder number is printed instead.
-            If mResult.DataTableResult.Rows(i).Item("Name").ToString <> "" Then
-                name = mResult.DataTableResult.Rows(i).Item("Name").ToString
-            Else
-                name = mResult.DataTableResult.Rows(i).Item("TpNo").ToString
-            End If
-
-            e.Graphics.DrawString(name, printFont, Brushes.Black, leftMargin + 40, y + count * printFont.Height)
-            e.Graphics.DrawString(mResult.DataTableResult.Rows(i).Item("Team").ToString, printFont, Brushes.Black, leftMargin + 210, y + count * printFont.Height)
+            e.Graphics.DrawString(a(1).Trim + "  -  " + ComboBoxResultRound.Text, strHead, System.Drawing.Brushes.Black, leftMargin, yPos + strFont.Height)
+            Dim hy As Integer = yPos + strFont.Height + strHead.Height + 3
+            e.Graphics.DrawLine(Pens.Black, leftMargin, hy, rightMargin, hy)
 
             Select Case rty
                 Case CRaceClass.RaceType.BestLap
-                    ' Empty cells are skipped because CDbl of DBNull would throw. Times print with
-                    ' three decimals, for example 12.3456 prints as 12.346.
-                    If mResult.DataTableResult.Rows(i).Item("Best Lap").ToString <> "" Then
-                        e.Graphics.DrawString(CDbl(mResult.DataTableResult.Rows(i).Item("Best Lap")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 64, y + count * printFont.Height, rightAlign)
-                    End If
-                    If mResult.DataTableResult.Rows(i).Item("DiffB").ToString <> "" Then
-                        e.Graphics.DrawString(CDbl(mResult.DataTableResult.Rows(i).Item("DiffB")).ToString("0.000"), printFont, Brushes.Black, rightMargin, y + count * printFont.Height, rightAlign)
-                    End If
+                    ' The race type label is drawn right aligned just above the heading rule.
+                    e.Graphics.DrawString("Best Lap", strFont, Brushes.Black, rightMargin, hy - strFont.Height, rightAlign)
                 Case CRaceClass.RaceType.CBest3Lap
-                    If mResult.DataTableResult.Rows(i).Item("Cont3").ToString <> "" Then
-                        e.Graphics.DrawString(CDbl(mResult.DataTableResult.Rows(i).Item("Cont3")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 64, y + count * printFont.Height, rightAlign)
-                    End If
-                    If mResult.DataTableResult.Rows(i).Item("DiffC").ToString <> "" Then
-                        e.Graphics.DrawString(CDbl(mResult.DataTableResult.Rows(i).Item("DiffC")).ToString("0.000"), printFont, Brushes.Black, rightMargin, y + count * printFont.Height, rightAlign)
-                    End If
+                    e.Graphics.DrawString("Cont3 Lap Best", strFont, Brushes.Black, rightMargin, hy - strFont.Height, rightAlign)
                 Case CRaceClass.RaceType.LapAndTime
-                    e.Graphics.DrawString(mResult.DataTableResult.Rows(i).Item("Laps").ToString, printFont, Brushes.Black, rightMargin - 160, y + count * printFont.Height, rightAlign)
-                    e.Graphics.DrawString(mResult.DataTableResult.Rows(i).Item("Race Time").ToString, printFont, Brushes.Black, rightMargin - 64, y + count * printFont.Height, rightAlign)
-                    If mResult.DataTableResult.Rows(i).Item("Best Lap").ToString <> "" Then
-                        e.Graphics.DrawString(CDbl(mResult.DataTableResult.Rows(i).Item("Best Lap")).ToString("0.000"), printFont, Brushes.Black, rightMargin, y + count * printFont.Height, rightAlign)
-                    End If
+                    e.Graphics.DrawString("Lap + Race Time", strFont, Brushes.Black, rightMargin, hy - strFont.Height, rightAlign)
             End Select
 
-        Next
+            ' The footer text is drawn at bottomMargin, so it sits below the margin bounds and outside
+            ' the rows area.
+            e.Graphics.DrawLine(Pens.Black, leftMargin, bottomMargin - printFont.Height, rightMargin, bottomMargin - printFont.Height)
+            e.Graphics.DrawString("Printed by " + Me.Text, printFont, Brushes.Black, leftMargin, bottomMargin)
+            e.Graphics.DrawString(Now.ToString, printFont, Brushes.Black, leftMargin + 500, bottomMargin)
 
-        ' The page count is rows / 50 rounded up. For example, 120 rows give 3 pages, and only
-        ' page 3 sets HasMorePages to False. With 0 rows the ceiling is 0, so a single page is
-        ' printed with headers only.
-        If page < Math.Ceiling(mResult.DataTableResult.Rows.Count / line) Then
-            e.HasMorePages = True
+            hy = hy + 13
+            e.Graphics.DrawString("Pos", strFont, Brushes.Black, leftMargin, hy)
+            e.Graphics.DrawString("Name", strFont, Brushes.Black, leftMargin + 40, hy)
+            e.Graphics.DrawString("Team / Car Name", strFont, Brushes.Black, leftMargin + 210, hy)
 
-        Else
-            e.HasMorePages = False
-            ' The Static counters are reset only after the last page, so the next print job starts
-            ' again from page 1 and row 0.
+            Select Case rty
+                Case CRaceClass.RaceType.BestLap
+                    e.Graphics.DrawString("Best Lap", strFont, Brushes.Black, rightMargin - 64, hy, rightAlign)
+                    e.Graphics.DrawString("Diff", strFont, Brushes.Black, rightMargin, hy, rightAlign)
+                Case CRaceClass.RaceType.CBest3Lap
+                    e.Graphics.DrawString("Cont 3 Best", strFont, Brushes.Black, rightMargin - 64, hy, rightAlign)
+                    e.Graphics.DrawString("Diff", strFont, Brushes.Black, rightMargin, hy, rightAlign)
+                Case CRaceClass.RaceType.LapAndTime
+                    e.Graphics.DrawString("Laps", strFont, Brushes.Black, rightMargin - 160, hy, rightAlign)
+                    e.Graphics.DrawString("Race Time", strFont, Brushes.Black, rightMargin - 64, hy, rightAlign)
+                    e.Graphics.DrawString("Best Lap", strFont, Brushes.Black, rightMargin, hy, rightAlign)
+            End Select
+
+            Dim y As Integer = hy + strFont.Height
+            count = 0
+
+            ' racePos is Static, so each PrintPage call resumes at the first row the previous page did
+            ' not print.
+            For i As Integer = racePos To mResult.DataTableResult.Rows.Count - 1
+
+                count += 1
+                ' The 51st pass stops the loop without drawing, so a page holds at most 50 rows and
+                ' racePos keeps that row for the next page.
+                If count > line Then
+                    racePos = i
+                    Exit For
+                End If
+
+                ' Pos is right aligned at leftMargin + 25, so positions of different widths end on the
+                ' same edge. count starts at 1, which leaves one printFont line between the column
+                ' headers and the first row.
+                e.Graphics.DrawString(mResult.DataTableResult.Rows(i).Item("Pos").ToString, printFont, Brushes.Black, leftMargin + 25, y + count * printFont.Height, rightAlign)
+
+                Dim name As String = ""
+                ' A driver with no entry in m_entry comes back from the left join as DBNull, whose
+                ' ToString is "". In that case the transponder number is printed instead.
+                If mResult.DataTableResult.Rows(i).Item("Name").ToString <> "" Then
+                    name = mResult.DataTableResult.Rows(i).Item("Name").ToString
+                Else
+                    name = mResult.DataTableResult.Rows(i).Item("TpNo").ToString
+                End If
+
+                e.Graphics.DrawString(name, printFont, Brushes.Black, leftMargin + 40, y + count * printFont.Height)
+                e.Graphics.DrawString(mResult.DataTableResult.Rows(i).Item("Team").ToString, printFont, Brushes.Black, leftMargin + 210, y + count * printFont.Height)
+
+                Select Case rty
+                    Case CRaceClass.RaceType.BestLap
+                        ' Empty cells are skipped because CDbl of DBNull would throw. Times print with
+                        ' three decimals, for example 12.3456 prints as 12.346.
+                        If mResult.DataTableResult.Rows(i).Item("Best Lap").ToString <> "" Then
+                            e.Graphics.DrawString(CDbl(mResult.DataTableResult.Rows(i).Item("Best Lap")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 64, y + count * printFont.Height, rightAlign)
+                        End If
+                        If mResult.DataTableResult.Rows(i).Item("DiffB").ToString <> "" Then
+                            e.Graphics.DrawString(CDbl(mResult.DataTableResult.Rows(i).Item("DiffB")).ToString("0.000"), printFont, Brushes.Black, rightMargin, y + count * printFont.Height, rightAlign)
+                        End If
+                    Case CRaceClass.RaceType.CBest3Lap
+                        If mResult.DataTableResult.Rows(i).Item("Cont3").ToString <> "" Then
+                            e.Graphics.DrawString(CDbl(mResult.DataTableResult.Rows(i).Item("Cont3")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 64, y + count * printFont.Height, rightAlign)
+                        End If
+                        If mResult.DataTableResult.Rows(i).Item("DiffC").ToString <> "" Then
+                            e.Graphics.DrawString(CDbl(mResult.DataTableResult.Rows(i).Item("DiffC")).ToString("0.000"), printFont, Brushes.Black, rightMargin, y + count * printFont.Height, rightAlign)
+                        End If
+                    Case CRaceClass.RaceType.LapAndTime
+                        e.Graphics.DrawString(mResult.DataTableResult.Rows(i).Item("Laps").ToString, printFont, Brushes.Black, rightMargin - 160, y + count * printFont.Height, rightAlign)
+                        e.Graphics.DrawString(mResult.DataTableResult.Rows(i).Item("Race Time").ToString, printFont, Brushes.Black, rightMargin - 64, y + count * printFont.Height, rightAlign)
+                        If mResult.DataTableResult.Rows(i).Item("Best Lap").ToString <> "" Then
+                            e.Graphics.DrawString(CDbl(mResult.DataTableResult.Rows(i).Item("Best Lap")).ToString("0.000"), printFont, Brushes.Black, rightMargin, y + count * printFont.Height, rightAlign)
+                        End If
+                End Select
+
+            Next
+
+            ' The page count is rows / 50 rounded up. For example, 120 rows give 3 pages, and only
+            ' page 3 sets HasMorePages to False. With 0 rows the ceiling is 0, so a single page is
+            ' printed with headers only.
+            If page < Math.Ceiling(mResult.DataTableResult.Rows.Count / line) Then
+                e.HasMorePages = True
+
+            Else
+                e.HasMorePages = False
+                ' The Static counters are reset after the last page, and by the Catch below when a
+                ' page fails, so the next print job starts again from page 1 and row 0.
+                page = 0
+                resultBestPos = 0
+                racePos = 0
+            End If
+        Catch ex As Exception
+            ' A job that fails part way leaves the counters for the next one at page 1 and row 0.
             page = 0
             resultBestPos = 0
             racePos = 0
-        End If
+            Throw
+        End Try
 
     End Sub
 
@@ -209,160 +217,167 @@ Partial Public Class FormMain
 
         page += 1
 
-        Dim printFont, strFont As Font
-        Dim strHead As Font
+        Try
+            Dim printFont, strFont As Font
+            Dim strHead As Font
 
-        Dim topMargin As Single
-        Dim bottomMargin As Single
+            Dim topMargin As Single
+            Dim bottomMargin As Single
 
-        Dim leftMargin As Single
-        Dim rightMargin As Single
+            Dim leftMargin As Single
+            Dim rightMargin As Single
 
-        Dim pageHeight As Single
-        Dim pageWidth As Single
+            Dim pageHeight As Single
+            Dim pageWidth As Single
 
-        Dim line As Integer = 50
-        Dim count As Integer = 0
+            Dim line As Integer = 50
+            Dim count As Integer = 0
 
-        With e.MarginBounds
-            leftMargin = .Left
-            topMargin = .Top
-            rightMargin = .Right
-            bottomMargin = .Bottom
+            With e.MarginBounds
+                leftMargin = .Left
+                topMargin = .Top
+                rightMargin = .Right
+                bottomMargin = .Bottom
 
-        End With
+            End With
 
-        pageWidth = rightMargin - leftMargin
-        pageHeight = bottomMargin - topMargin
+            pageWidth = rightMargin - leftMargin
+            pageHeight = bottomMargin - topMargin
 
-        strHead = New Font("Arial", 18.0F)
-        strFont = New Font("Arial", 8.0F)
-        printFont = New Font("Arial", 10.0F)
+            strHead = New Font("Arial", 18.0F)
+            strFont = New Font("Arial", 8.0F)
+            printFont = New Font("Arial", 10.0F)
 
-        Dim rightAlign As New StringFormat
-        rightAlign.Alignment = StringAlignment.Far
+            Dim rightAlign As New StringFormat
+            rightAlign.Alignment = StringAlignment.Far
 
-        Dim yPos As Integer = CInt(topMargin)
-        e.Graphics.DrawString(mEvent.EventName, strFont, Brushes.Black, leftMargin, yPos)
+            Dim yPos As Integer = CInt(topMargin)
+            e.Graphics.DrawString(mEvent.EventName, strFont, Brushes.Black, leftMargin, yPos)
 
-        Dim a As String() = ComboBoxResultTotalClass.Text.Split(CChar(":"))
+            Dim a As String() = ComboBoxResultTotalClass.Text.Split(CChar(":"))
 
-        e.Graphics.DrawString(a(1).Trim + "  -  " + ComboBoxResultTotalRound.Text + "  -  Total", strHead, Brushes.Black, leftMargin, yPos + strFont.Height)
-        Dim hy As Integer = yPos + strFont.Height + strHead.Height + 3
-        e.Graphics.DrawLine(Pens.Black, leftMargin, hy, rightMargin, hy)
+            e.Graphics.DrawString(a(1).Trim + "  -  " + ComboBoxResultTotalRound.Text + "  -  Total", strHead, Brushes.Black, leftMargin, yPos + strFont.Height)
+            Dim hy As Integer = yPos + strFont.Height + strHead.Height + 3
+            e.Graphics.DrawLine(Pens.Black, leftMargin, hy, rightMargin, hy)
 
-        Select Case rty
-            Case CRaceClass.RaceType.BestLap
-                e.Graphics.DrawString("Best Lap", strFont, Brushes.Black, rightMargin, hy - strFont.Height, rightAlign)
-            Case CRaceClass.RaceType.CBest3Lap
-                e.Graphics.DrawString("Cont3 Lap Best", strFont, Brushes.Black, rightMargin, hy - strFont.Height, rightAlign)
-            Case CRaceClass.RaceType.LapAndTime
-                e.Graphics.DrawString("Lap + Race Time", strFont, Brushes.Black, rightMargin, hy - strFont.Height, rightAlign)
-        End Select
+            Select Case rty
+                Case CRaceClass.RaceType.BestLap
+                    e.Graphics.DrawString("Best Lap", strFont, Brushes.Black, rightMargin, hy - strFont.Height, rightAlign)
+                Case CRaceClass.RaceType.CBest3Lap
+                    e.Graphics.DrawString("Cont3 Lap Best", strFont, Brushes.Black, rightMargin, hy - strFont.Height, rightAlign)
+                Case CRaceClass.RaceType.LapAndTime
+                    e.Graphics.DrawString("Lap + Race Time", strFont, Brushes.Black, rightMargin, hy - strFont.Height, rightAlign)
+            End Select
 
-        e.Graphics.DrawLine(Pens.Black, leftMargin, bottomMargin - printFont.Height, rightMargin, bottomMargin - printFont.Height)
-        e.Graphics.DrawString("Printed by " + Me.Text, printFont, Brushes.Black, leftMargin, bottomMargin)
-        e.Graphics.DrawString(Now.ToString, printFont, Brushes.Black, leftMargin + 500, bottomMargin)
+            e.Graphics.DrawLine(Pens.Black, leftMargin, bottomMargin - printFont.Height, rightMargin, bottomMargin - printFont.Height)
+            e.Graphics.DrawString("Printed by " + Me.Text, printFont, Brushes.Black, leftMargin, bottomMargin)
+            e.Graphics.DrawString(Now.ToString, printFont, Brushes.Black, leftMargin + 500, bottomMargin)
 
-        hy = hy + 13
-        e.Graphics.DrawString("Pos", strFont, Brushes.Black, leftMargin, hy)
-        e.Graphics.DrawString("Name", strFont, Brushes.Black, leftMargin + 40, hy)
-        e.Graphics.DrawString("Team / Car Name", strFont, Brushes.Black, leftMargin + 210, hy)
+            hy = hy + 13
+            e.Graphics.DrawString("Pos", strFont, Brushes.Black, leftMargin, hy)
+            e.Graphics.DrawString("Name", strFont, Brushes.Black, leftMargin + 40, hy)
+            e.Graphics.DrawString("Team / Car Name", strFont, Brushes.Black, leftMargin + 210, hy)
 
-        Select Case rty
+            Select Case rty
 
-            Case CRaceClass.RaceType.BestLap
-                ' Every column sits 20 units further left than in the round result, which frees
-                ' the right edge for the R column.
-                e.Graphics.DrawString("Best Lap", strFont, Brushes.Black, rightMargin - 84, hy, rightAlign)
-                e.Graphics.DrawString("Diff", strFont, Brushes.Black, rightMargin - 20, hy, rightAlign)
-            Case CRaceClass.RaceType.CBest3Lap
-                e.Graphics.DrawString("Cont 3 Best", strFont, Brushes.Black, rightMargin - 84, hy, rightAlign)
-                e.Graphics.DrawString("Diff", strFont, Brushes.Black, rightMargin - 20, hy, rightAlign)
-            Case CRaceClass.RaceType.LapAndTime
-                e.Graphics.DrawString("Laps", strFont, Brushes.Black, rightMargin - 180, hy, rightAlign)
-                e.Graphics.DrawString("Race Time", strFont, Brushes.Black, rightMargin - 84, hy, rightAlign)
-                e.Graphics.DrawString("Best Lap", strFont, Brushes.Black, rightMargin - 20, hy, rightAlign)
+                Case CRaceClass.RaceType.BestLap
+                    ' Every column sits 20 units further left than in the round result, which frees
+                    ' the right edge for the R column.
+                    e.Graphics.DrawString("Best Lap", strFont, Brushes.Black, rightMargin - 84, hy, rightAlign)
+                    e.Graphics.DrawString("Diff", strFont, Brushes.Black, rightMargin - 20, hy, rightAlign)
+                Case CRaceClass.RaceType.CBest3Lap
+                    e.Graphics.DrawString("Cont 3 Best", strFont, Brushes.Black, rightMargin - 84, hy, rightAlign)
+                    e.Graphics.DrawString("Diff", strFont, Brushes.Black, rightMargin - 20, hy, rightAlign)
+                Case CRaceClass.RaceType.LapAndTime
+                    e.Graphics.DrawString("Laps", strFont, Brushes.Black, rightMargin - 180, hy, rightAlign)
+                    e.Graphics.DrawString("Race Time", strFont, Brushes.Black, rightMargin - 84, hy, rightAlign)
+                    e.Graphics.DrawString("Best Lap", strFont, Brushes.Black, rightMargin - 20, hy, rightAlign)
 
-        End Select
+            End Select
 
-        e.Graphics.DrawString("R", strFont, Brushes.Black, rightMargin, hy, rightAlign)
+            e.Graphics.DrawString("R", strFont, Brushes.Black, rightMargin, hy, rightAlign)
 
-        Dim y As Integer = hy + strFont.Height
-        count = 0
+            Dim y As Integer = hy + strFont.Height
+            count = 0
 
-        With mResult.DataTableResultTotal
+            With mResult.DataTableResultTotal
 
-            ' The total print keeps its own Static row index, so printing a round result does not
-            ' shift where the total print resumes.
-            For i = resultTotalPos To .Rows.Count - 1
+                ' The total print keeps its own Static row index, so printing a round result does not
+                ' shift where the total print resumes.
+                For i = resultTotalPos To .Rows.Count - 1
 
-                count += 1
-                If count > line Then
-                    resultTotalPos = i
-                    Exit For
-                End If
+                    count += 1
+                    If count > line Then
+                        resultTotalPos = i
+                        Exit For
+                    End If
 
-                e.Graphics.DrawString(.Rows(i).Item("Pos").ToString, printFont, Brushes.Black, leftMargin + 25, y + count * printFont.Height, rightAlign)
+                    e.Graphics.DrawString(.Rows(i).Item("Pos").ToString, printFont, Brushes.Black, leftMargin + 25, y + count * printFont.Height, rightAlign)
 
-                Dim name As String = ""
-                If .Rows(i).Item("Name").ToString <> "" Then
-                    name = .Rows(i).Item("Name").ToString
+                    Dim name As String = ""
+                    If .Rows(i).Item("Name").ToString <> "" Then
+                        name = .Rows(i).Item("Name").ToString
+                    Else
+                        name = .Rows(i).Item("TpNo").ToString
+                    End If
+
+                    e.Graphics.DrawString(name, printFont, Brushes.Black, leftMargin + 40, y + count * printFont.Height)
+                    e.Graphics.DrawString(.Rows(i).Item("Team").ToString, printFont, Brushes.Black, leftMargin + 210, y + count * printFont.Height)
+
+                    Select Case rty
+                        Case CRaceClass.RaceType.BestLap
+                            If .Rows(i).Item("Best Lap").ToString <> "" Then
+                                e.Graphics.DrawString(CDbl(.Rows(i).Item("Best Lap")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 84, y + count * printFont.Height, rightAlign)
+                            End If
+                            If .Rows(i).Item("DiffB").ToString <> "" Then
+                                e.Graphics.DrawString(CDbl(.Rows(i).Item("DiffB")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 20, y + count * printFont.Height, rightAlign)
+                            End If
+                            If .Rows(i).Item("RB").ToString <> "" Then
+                                ' Ranking points are printed without a number format, unlike the
+                                ' times.
+                                e.Graphics.DrawString(CDbl(.Rows(i).Item("RB")).ToString, printFont, Brushes.Black, rightMargin, y + count * printFont.Height, rightAlign)
+                            End If
+                        Case CRaceClass.RaceType.CBest3Lap
+                            If .Rows(i).Item("Cont3").ToString <> "" Then
+                                e.Graphics.DrawString(CDbl(.Rows(i).Item("Cont3")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 84, y + count * printFont.Height, rightAlign)
+                            End If
+                            If .Rows(i).Item("DiffC").ToString <> "" Then
+                                e.Graphics.DrawString(CDbl(.Rows(i).Item("DiffC")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 20, y + count * printFont.Height, rightAlign)
+                            End If
+                            If .Rows(i).Item("RC").ToString <> "" Then
+                                e.Graphics.DrawString(CDbl(.Rows(i).Item("RC")).ToString, printFont, Brushes.Black, rightMargin, y + count * printFont.Height, rightAlign)
+                            End If
+                        Case CRaceClass.RaceType.LapAndTime
+                            e.Graphics.DrawString(.Rows(i).Item("Laps").ToString, printFont, Brushes.Black, rightMargin - 180, y + count * printFont.Height, rightAlign)
+                            e.Graphics.DrawString(.Rows(i).Item("Race Time").ToString, printFont, Brushes.Black, rightMargin - 84, y + count * printFont.Height, rightAlign)
+                            If .Rows(i).Item("Best Lap").ToString <> "" Then
+                                e.Graphics.DrawString(CDbl(.Rows(i).Item("Best Lap")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 20, y + count * printFont.Height, rightAlign)
+                            End If
+                            If .Rows(i).Item("RT").ToString <> "" Then
+                                e.Graphics.DrawString(CDbl(.Rows(i).Item("RT")).ToString, printFont, Brushes.Black, rightMargin, y + count * printFont.Height, rightAlign)
+                            End If
+                    End Select
+
+                Next
+
+                ' The rule is the same as in the round result: 50 rows per page, and the counters are
+                ' reset on the last page or when a page fails.
+                If page < Math.Ceiling(.Rows.Count / line) Then
+                    e.HasMorePages = True
+
                 Else
-                    name = .Rows(i).Item("TpNo").ToString
+                    e.HasMorePages = False
+                    page = 0
+                    resultTotalPos = 0
                 End If
 
-                e.Graphics.DrawString(name, printFont, Brushes.Black, leftMargin + 40, y + count * printFont.Height)
-                e.Graphics.DrawString(.Rows(i).Item("Team").ToString, printFont, Brushes.Black, leftMargin + 210, y + count * printFont.Height)
-
-                Select Case rty
-                    Case CRaceClass.RaceType.BestLap
-                        If .Rows(i).Item("Best Lap").ToString <> "" Then
-                            e.Graphics.DrawString(CDbl(.Rows(i).Item("Best Lap")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 84, y + count * printFont.Height, rightAlign)
-                        End If
-                        If .Rows(i).Item("DiffB").ToString <> "" Then
-                            e.Graphics.DrawString(CDbl(.Rows(i).Item("DiffB")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 20, y + count * printFont.Height, rightAlign)
-                        End If
-                        If .Rows(i).Item("RB").ToString <> "" Then
-                            ' Ranking points are printed without a number format, unlike the
-                            ' times.
-                            e.Graphics.DrawString(CDbl(.Rows(i).Item("RB")).ToString, printFont, Brushes.Black, rightMargin, y + count * printFont.Height, rightAlign)
-                        End If
-                    Case CRaceClass.RaceType.CBest3Lap
-                        If .Rows(i).Item("Cont3").ToString <> "" Then
-                            e.Graphics.DrawString(CDbl(.Rows(i).Item("Cont3")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 84, y + count * printFont.Height, rightAlign)
-                        End If
-                        If .Rows(i).Item("DiffC").ToString <> "" Then
-                            e.Graphics.DrawString(CDbl(.Rows(i).Item("DiffC")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 20, y + count * printFont.Height, rightAlign)
-                        End If
-                        If .Rows(i).Item("RC").ToString <> "" Then
-                            e.Graphics.DrawString(CDbl(.Rows(i).Item("RC")).ToString, printFont, Brushes.Black, rightMargin, y + count * printFont.Height, rightAlign)
-                        End If
-                    Case CRaceClass.RaceType.LapAndTime
-                        e.Graphics.DrawString(.Rows(i).Item("Laps").ToString, printFont, Brushes.Black, rightMargin - 180, y + count * printFont.Height, rightAlign)
-                        e.Graphics.DrawString(.Rows(i).Item("Race Time").ToString, printFont, Brushes.Black, rightMargin - 84, y + count * printFont.Height, rightAlign)
-                        If .Rows(i).Item("Best Lap").ToString <> "" Then
-                            e.Graphics.DrawString(CDbl(.Rows(i).Item("Best Lap")).ToString("0.000"), printFont, Brushes.Black, rightMargin - 20, y + count * printFont.Height, rightAlign)
-                        End If
-                        If .Rows(i).Item("RT").ToString <> "" Then
-                            e.Graphics.DrawString(CDbl(.Rows(i).Item("RT")).ToString, printFont, Brushes.Black, rightMargin, y + count * printFont.Height, rightAlign)
-                        End If
-                End Select
-
-            Next
-
-            ' The rule is the same as in the round result: 50 rows per page, and the counters are
-            ' reset only on the last page.
-            If page < Math.Ceiling(.Rows.Count / line) Then
-                e.HasMorePages = True
-
-            Else
-                e.HasMorePages = False
-                page = 0
-                resultTotalPos = 0
-            End If
-
-        End With
+            End With
+        Catch ex As Exception
+            ' A job that fails part way leaves the counters for the next one at page 1 and row 0.
+            page = 0
+            resultTotalPos = 0
+            Throw
+        End Try
 
     End Sub
 

@@ -106,6 +106,35 @@ Public Class ResultsTests
         Assert.Equal({308, 308, 305}, result.DataTableResultTotalPoint.Rows.Cast(Of DataRow)().Select(Function(x) CInt(x("Total2"))))
     End Sub
 
+    ''' <summary>
+    ''' A result or total print that fails on its first page (no class chosen) leaves the next print
+    ''' of 51 rows to start on page 1, so it goes on to the second page for rows 51 on.
+    ''' </summary>
+    <Fact>
+    Public Sub ResultPrintsAfterAFailedOneStartAgainOnPageOne()
+        Dim f As FormMain = Global.Race.My.MyProject.Forms.FormMain
+        f.mEvent.FindByID(ev)
+        GetType(FormMain).GetMethod("UpdateRaceSelectComboBox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
+        Using bmp As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(bmp)
+            For Each p In {(f.ComboBoxResultClass, "PrintDocumentResult_PrintPage", f.mResult.DataTableResult),
+                           (f.ComboBoxResultTotalClass, "PrintDocumentResultTotal_PrintPage", f.mResult.DataTableResultTotal)}
+                Dim page = Function()
+                               Dim e As New Printing.PrintPageEventArgs(g, New Rectangle(50, 50, 750, 1000), New Rectangle(0, 0, 850, 1100), Nothing)
+                               GetType(FormMain).GetMethod(p.Item2, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, e})
+                               Return e.HasMorePages
+                           End Function
+                p.Item1.SelectedIndex = -1
+                Assert.Throws(Of Reflection.TargetInvocationException)(Function() page())
+                p.Item1.SelectedIndex = 0
+                While p.Item3.Rows.Count < 51
+                    p.Item3.Rows.Add()
+                End While
+                Assert.True(page())
+                Assert.False(page())
+            Next
+        End Using
+    End Sub
+
     ''' <summary>An event without QF rounds leaves FormMain's round combos unselected: the summary button keeps the points.</summary>
     <Fact>
     Public Sub PointSummaryWithoutARoundChosenKeepsThePoints()
