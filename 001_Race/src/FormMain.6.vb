@@ -407,6 +407,11 @@ Partial Public Class FormMain
         e.Graphics.DrawString("Printed by sytenix's Race", fontSmall, Brushes.Black, left_t, bottom_t)
         e.Graphics.DrawString(Now.ToString, fontSmall, Brushes.Black, left_t + 500, bottom_t)
 
+        fontLarge.Dispose()
+        fontMedium.Dispose()
+        fontSmall.Dispose()
+        fontLap.Dispose()
+        sf.Dispose()
     End Sub
 
     Private Sub ButtonPrintResult_Click(sender As Object, e As EventArgs) Handles ButtonResultPrint.Click

@@ -172,6 +172,10 @@ Partial Public Class FormMain
                 resultBestPos = 0
                 racePos = 0
             End If
+            strHead.Dispose()
+            strFont.Dispose()
+            printFont.Dispose()
+            rightAlign.Dispose()
         Catch ex As Exception
             ' A job that fails part way leaves the counters for the next one at page 1 and row 0.
             page = 0
@@ -372,6 +376,10 @@ Partial Public Class FormMain
                 End If
 
             End With
+            strHead.Dispose()
+            strFont.Dispose()
+            printFont.Dispose()
+            rightAlign.Dispose()
         Catch ex As Exception
             ' A job that fails part way leaves the counters for the next one at page 1 and row 0.
             page = 0
@@ -448,9 +456,11 @@ Partial Public Class FormMain
         ' earlier class or round from being mixed in.
         dataTableBestResult.Clear()
 
-        dataAdapter.Fill(dataTableBestResult)
-
-        dataAdapter.Dispose()
+        Try
+            dataAdapter.Fill(dataTableBestResult)
+        Finally
+            dataAdapter.Dispose()
+        End Try
 
     End Sub
 

@@ -645,6 +645,11 @@ Partial Public Class FormMain
         ' The footer is drawn at MarginBounds.Bottom, below the printed table area.
         e.Graphics.DrawString(Now.ToString(), PrintFontL, Brushes.Black, printRight, printBottom, sfRight)
 
+        PrintFontHL.Dispose()
+        PrintFontM.Dispose()
+        PrintFontL.Dispose()
+        sf.Dispose()
+        sfRight.Dispose()
     End Sub
 
     Private Sub ButtonPrintResultTotalPoint_Click(sender As Object, e As EventArgs) Handles ButtonPrintResultTotalPoint.Click
