@@ -78,7 +78,8 @@ Partial Public Class FormMain
         Dim classId As Integer
 
         mEvent.ComboIndexToClassId(ComboBoxPointResultTotalClass.SelectedIndex, classId)
-        ' Converts the index back to a 1-based round count; with no selection this passes 0.
+        ' Converts the index back to a 1-based round count; with no selection nothing is regrouped.
+        If ComboBoxPointRoundEffective.SelectedIndex = -1 Then Exit Sub
         Call FormEvent.SetOrderPoint(1, classId, ComboBoxPointRoundEffective.SelectedIndex + 1, 0)
 
         ' Heats and car numbers are regrouped only after points ordering, using this class's

@@ -135,9 +135,12 @@ Public Class ResultsTests
         End Using
     End Sub
 
-    ''' <summary>An event without QF rounds leaves FormMain's round combos unselected: the summary button keeps the points.</summary>
+    ''' <summary>
+    ''' An event without QF rounds and a class without a points count leave FormMain's round combos
+    ''' unselected: the summary and re-grouping buttons keep the points.
+    ''' </summary>
     <Fact>
-    Public Sub PointSummaryWithoutARoundChosenKeepsThePoints()
+    Public Sub PointButtonsWithoutARoundChosenKeepThePoints()
         FirstRoundAndBsSecond()
         result.PointSummaryResult(ev, 1, 1, 2, 1)
         Dim f As FormMain = Global.Race.My.MyProject.Forms.FormMain
@@ -148,7 +151,9 @@ Public Class ResultsTests
         f.ComboBoxPointResultTotalClass.SelectedIndex = 0
         Assert.Equal(-1, f.ComboBoxPointRound.SelectedIndex)
 
-        GetType(FormMain).GetMethod("ButtonPointSummary_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
+        For Each button As String In {"ButtonPointSummary_Click", "ButtonPointReGrouping_Click"}
+            GetType(FormMain).GetMethod(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
+        Next
         Assert.Equal(3L, CLng(New SQLite.SQLiteCommand("select count(*) from result_point where event_id = " & ev, FormMain.con).ExecuteScalar()))
     End Sub
 
