@@ -106,6 +106,57 @@ Public Class ResultsTests
         Assert.Equal({308, 308, 305}, result.DataTableResultTotalPoint.Rows.Cast(Of DataRow)().Select(Function(x) CInt(x("Total2"))))
     End Sub
 
+    ''' <summary>
+    ''' A result or total print that fails on its first page (no class chosen) leaves the next print
+    ''' of 51 rows to start on page 1, so it goes on to the second page for rows 51 on.
+    ''' </summary>
+    <Fact>
+    Public Sub ResultPrintsAfterAFailedOneStartAgainOnPageOne()
+        Dim f As FormMain = Global.Race.My.MyProject.Forms.FormMain
+        f.mEvent.FindByID(ev)
+        GetType(FormMain).GetMethod("UpdateRaceSelectComboBox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
+        Using bmp As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(bmp)
+            For Each p In {(f.ComboBoxResultClass, "PrintDocumentResult_PrintPage", f.mResult.DataTableResult),
+                           (f.ComboBoxResultTotalClass, "PrintDocumentResultTotal_PrintPage", f.mResult.DataTableResultTotal)}
+                Dim page = Function()
+                               Dim e As New Printing.PrintPageEventArgs(g, New Rectangle(50, 50, 750, 1000), New Rectangle(0, 0, 850, 1100), Nothing)
+                               GetType(FormMain).GetMethod(p.Item2, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, e})
+                               Return e.HasMorePages
+                           End Function
+                p.Item1.SelectedIndex = -1
+                Assert.Throws(Of Reflection.TargetInvocationException)(Function() page())
+                p.Item1.SelectedIndex = 0
+                While p.Item3.Rows.Count < 51
+                    p.Item3.Rows.Add()
+                End While
+                Assert.True(page())
+                Assert.False(page())
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' An event without QF rounds and a class without a points count leave FormMain's round combos
+    ''' unselected: the summary and re-grouping buttons keep the points.
+    ''' </summary>
+    <Fact>
+    Public Sub PointButtonsWithoutARoundChosenKeepThePoints()
+        FirstRoundAndBsSecond()
+        result.PointSummaryResult(ev, 1, 1, 2, 1)
+        Dim f As FormMain = Global.Race.My.MyProject.Forms.FormMain
+        f.mEvent.FindByID(ev)
+        f.mEvent.QFRaceCount = 0
+        f.ComboBoxPointResultTotalClass.Items.Clear()
+        f.ComboBoxPointResultTotalClass.Items.Add(f.mEvent.CmbClassList(0))
+        f.ComboBoxPointResultTotalClass.SelectedIndex = 0
+        Assert.Equal(-1, f.ComboBoxPointRound.SelectedIndex)
+
+        For Each button As String In {"ButtonPointSummary_Click", "ButtonPointReGrouping_Click"}
+            GetType(FormMain).GetMethod(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
+        Next
+        Assert.Equal(3L, CLng(New SQLite.SQLiteCommand("select count(*) from result_point where event_id = " & ev, FormMain.con).ExecuteScalar()))
+    End Sub
+
     <Fact>
     Public Sub PointsCountTheTimeAdjustInSecondsAndNothingForADeletedSession()
         Dim a As Integer = Run("A", 1, 11000, 11000, 11000, 11000, 11000)
@@ -159,6 +210,49 @@ Public Class ResultsTests
         Dim d As New CRaceDriver With {.EventID = ev, .ClassID = 2, .TpNo = Tp("B"), .DriverName = "B"}
         d.Write(FormMain.con)
         Assert.True(db.IsExistTPN(Tp("B"), New CRaceIdentify With {.EventID = ev}))
+    End Sub
+
+    ''' <summary>
+    ''' FormMain's lap check with a CP session above a QF one: adjusting and voiding the QF session
+    ''' re-totals the QF round, and a transponder change applies to the class the lap check shows.
+    ''' </summary>
+    <Fact>
+    Public Sub LapCheckMenusActOnTheSelectedSessionsRoundAndTheShownClass()
+        Dim cp As Integer = Run("A", 1, 11000, 11000)
+        Run("A", 1, 10500, 10500)
+        Using cmd As New SQLite.SQLiteCommand("update session_h set round_cd = 0 where session_id = " & cp, FormMain.con)
+            cmd.ExecuteNonQuery()
+        End Using
+        Dim f As FormMain = Global.Race.My.MyProject.Forms.FormMain
+        f.mEvent.RaceIdentify.EventID = ev
+        f.mEvent.RaceIdentify.ClassID = 2
+        f.ComboBoxLapCheckClass.Items.Clear()
+        f.ComboBoxLapCheckClass.Items.Add("1:Touring")
+        f.ComboBoxLapCheckClass.SelectedIndex = 0
+        Dim menu = Sub(name As String) GetType(FormMain).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
+        Dim qfLaps = Function() New SQLite.SQLiteCommand("select best_time_laps from result_best where round_cd = 1 and event_id = " & ev, FormMain.con).ExecuteScalar()
+        ' Each dialog the menus open gets its input and OK: a lap adjustment of 1, a new transponder, OK to the void question.
+        Dim ok As New Timer With {.Interval = 200}
+        AddHandler ok.Tick, Sub()
+                                Global.Race.My.MyProject.Forms.FormSessionEdit.TextBoxLapAdj.Text = "1"
+                                Global.Race.My.MyProject.Forms.FormTpnEdit.TextBoxToTPN.Text = Tp("Z")
+                                Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList().ForEach(Sub(x) x.DialogResult = DialogResult.OK)
+                            End Sub
+        ok.Start()
+        Try
+            f.DataGridViewLapCheckSession.Rows(1).Selected = True
+            menu("ToolStripMenuItemEditSession_Click")
+            Assert.Equal(3L, CLng(qfLaps()))
+            f.DataGridViewLapCheckSession.Rows(1).Selected = True
+            menu("ToolStripMenuItemDeleteSession_Click")
+            Assert.Null(qfLaps())
+
+            f.DataGridViewLapCheckDriver.Rows(0).Selected = True
+            menu("ToolStripMenuItemChangeTPN_Click")
+        Finally
+            ok.Dispose()
+        End Try
+        Assert.Equal(1L, CLng(New SQLite.SQLiteCommand("select count(*) from m_entry where class_id = 1 and tp_no = '" & Tp("Z") & "'", FormMain.con).ExecuteScalar()))
     End Sub
 
 End Class
