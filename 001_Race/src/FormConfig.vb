@@ -94,7 +94,7 @@ Public Class FormConfig
     ''' Load fires each time the dialog is shown, so it opens with the saved settings; edits not yet
     ''' saved stay when it regains focus, for example after a message box.
     ''' </summary>
-    Private Sub FormConfig_Activated(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FormConfig_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         'retrieve all settings
         TextBoxTrackName.Text = My.Settings.trackName
