@@ -4,8 +4,6 @@ using System.ComponentModel;
 using System.ComponentModel.Design;
 using System.Configuration;
 using System.Diagnostics;
-using System.Runtime.CompilerServices;
-using System.Threading;
 using global::Microsoft.VisualBasic;
 using global::Microsoft.VisualBasic.CompilerServices;
 
@@ -27,7 +25,7 @@ namespace TimingBoardHD.My
 
 		private static MySettings defaultInstance = (MySettings)SettingsBase.Synchronized(new MySettings());
 
-		private static object addedHandlerLockObject = RuntimeHelpers.GetObjectValue(new object());
+		private static object addedHandlerLockObject = new object();
 
 		public static MySettings Default
 		{
@@ -35,23 +33,12 @@ namespace TimingBoardHD.My
 			{
 				if (!MySettings.addedHandler)
 				{
-					object obj = MySettings.addedHandlerLockObject;
-					ObjectFlowControl.CheckForSyncLockOnValueType(obj);
-					bool flag = false;
-					try
+					lock (MySettings.addedHandlerLockObject)
 					{
-						Monitor.Enter(obj, ref flag);
 						if (!MySettings.addedHandler)
 						{
 							MyProject.Application.Shutdown += MySettings.AutoSaveSettings;
 							MySettings.addedHandler = true;
-						}
-					}
-					finally
-					{
-						if (flag)
-						{
-							Monitor.Exit(obj);
 						}
 					}
 				}
@@ -64,7 +51,7 @@ namespace TimingBoardHD.My
 		{
 			get
 			{
-				return Conversions.ToInteger(this["FormWidth"]);
+				return (int)this["FormWidth"];
 			}
 			set
 			{
@@ -77,7 +64,7 @@ namespace TimingBoardHD.My
 		{
 			get
 			{
-				return Conversions.ToInteger(this["FormHight"]);
+				return (int)this["FormHight"];
 			}
 			set
 			{
@@ -90,7 +77,7 @@ namespace TimingBoardHD.My
 		{
 			get
 			{
-				return Conversions.ToInteger(this["FormPosX"]);
+				return (int)this["FormPosX"];
 			}
 			set
 			{
@@ -103,7 +90,7 @@ namespace TimingBoardHD.My
 		{
 			get
 			{
-				return Conversions.ToInteger(this["FormPosY"]);
+				return (int)this["FormPosY"];
 			}
 			set
 			{
@@ -116,7 +103,7 @@ namespace TimingBoardHD.My
 		{
 			get
 			{
-				return Conversions.ToBoolean(this["MaxScreen"]);
+				return (bool)this["MaxScreen"];
 			}
 			set
 			{

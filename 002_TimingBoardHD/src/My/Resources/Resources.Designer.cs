@@ -22,13 +22,11 @@ namespace TimingBoardHD.My.Resources
 		{
 			get
 			{
-				ResourceManager resourceManager = Resources.resourceMan;
-				if (object.ReferenceEquals(resourceManager, null))
+				if (object.ReferenceEquals(Resources.resourceMan, null))
 				{
-					resourceManager = new ResourceManager("TimingBoardHD.Resources", typeof(Resources).Assembly);
-					Resources.resourceMan = resourceManager;
+					Resources.resourceMan = new ResourceManager("TimingBoardHD.Resources", typeof(Resources).Assembly);
 				}
-				return resourceManager;
+				return Resources.resourceMan;
 			}
 		}
 
