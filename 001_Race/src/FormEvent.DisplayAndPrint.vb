@@ -10,7 +10,7 @@ Partial Public Class FormEvent
 
     End Sub
 
-    Private Sub ButtonEventSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonEventSelect.Click
+    Private Sub ButtonEventSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonEventSelect.Click
 
         If DialogEventList.ShowDialog() = Windows.Forms.DialogResult.OK Then
             'コピーイベントの作成

@@ -72,13 +72,13 @@ Partial Public Class FormMain
                         strCarNo = "0"
                     End If
 
-                    Dim lap_time As String
+                    Dim strRaceTime As String
                     If Not IsDBNull(mrow("Race Time")) Then
                         ' Drops the first three characters, e.g. "00:05:12.345" becomes
                         ' "05:12.345".
-                        lap_time = mrow("Race Time").ToString.Substring(3)
+                        strRaceTime = mrow("Race Time").ToString.Substring(3)
                     Else
-                        lap_time = ""
+                        strRaceTime = ""
                     End If
 
                     Dim strBestLap As String = ""
@@ -106,7 +106,7 @@ Partial Public Class FormMain
                                 mrow("Name").ToString & vbTab & _
                                 mrow("Team").ToString & vbTab & _
                                 mrow("Laps").ToString & vbTab & _
-                                lap_time & vbTab & _
+                                strRaceTime & vbTab & _
                                 strBestLap & vbTab & _
                                 strLastLap & vbTab & _
                                 mrow("Pos").ToString & vbTab & _

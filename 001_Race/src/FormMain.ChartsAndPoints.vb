@@ -43,25 +43,25 @@ Partial Public Class FormMain
         dataTableH = New DataTable
         dataTableD = New DataTable
 
-        Dim WhereStr As String = ""
-        Dim orderStr As String
+        Dim orderByStr As String = ""
+        Dim legendStr As String
 
         Try
             With mEvent.RaceIdentify
                 Select Case mEvent.CurrentRaceType
 
                     Case CRaceClass.RaceType.BestLap                ' BestLapレース
-                        ' WhereStr is spliced into ORDER BY ahead of cn.car_no, so each fragment
+                        ' orderByStr is spliced into ORDER BY ahead of cn.car_no, so each fragment
                         ' must end with ", ". Case Else leaves it empty and sorts by car number
                         ' only. The series index, and the gap chart's reference row, follow this
                         ' order.
-                        WhereStr = " h.best_lap, "
+                        orderByStr = " h.best_lap, "
                     Case CRaceClass.RaceType.CBest3Lap              ' Cont.BestLapレース
-                        WhereStr = " h.cont_best_lap, "
+                        orderByStr = " h.cont_best_lap, "
                     Case CRaceClass.RaceType.LapAndTime             ' ラップ＆タイムレース
                         ' Adjusted laps come first, most first. Ties are broken by the smaller
                         ' adjusted session time.
-                        WhereStr = " (h.laps + h.lap_adjust) desc, (h.session_time + h.time_adjust), "
+                        orderByStr = " (h.laps + h.lap_adjust) desc, (h.session_time + h.time_adjust), "
                     Case Else
                 End Select
 
@@ -83,7 +83,7 @@ Partial Public Class FormMain
                               + " and h.round_cd = @round_cd" _
                               + " and h.round_num = @round_num" _
                               + " and h.heat = @heat" _
-                              + " order by " + WhereStr + "cn.car_no"
+                              + " order by " + orderByStr + "cn.car_no"
 
                 ' The left joins keep heat rows without a car number or entry, hence the DBNull
                 ' checks for the legend.
@@ -121,21 +121,21 @@ Partial Public Class FormMain
                     .Series.Add(loop1)
                     .Series(loop1).ChartType = DataVisualization.Charting.SeriesChartType.Point
 
-                    orderStr = ""
+                    legendStr = ""
                     ' The legend reads "#carNo driver". When the driver is null or empty, it falls
                     ' back to the TP number.
                     If Not (dataTableH.Rows(loop1)("CarNo") Is System.DBNull.Value) Then
-                        orderStr = "#" + dataTableH.Rows(loop1)("CarNo").ToString() + " "
+                        legendStr = "#" + dataTableH.Rows(loop1)("CarNo").ToString() + " "
                     End If
                     If dataTableH.Rows(loop1)("Driver") Is System.DBNull.Value Then
-                        orderStr = orderStr + dataTableH.Rows(loop1)("TPNum").ToString()
+                        legendStr = legendStr + dataTableH.Rows(loop1)("TPNum").ToString()
                     ElseIf dataTableH.Rows(loop1)("Driver") = "" Then
-                        orderStr = orderStr + dataTableH.Rows(loop1)("TPNum").ToString()
+                        legendStr = legendStr + dataTableH.Rows(loop1)("TPNum").ToString()
                     Else
-                        orderStr = orderStr + dataTableH.Rows(loop1)("Driver").ToString()
+                        legendStr = legendStr + dataTableH.Rows(loop1)("Driver").ToString()
                     End If
 
-                    .Series(loop1).LegendText = orderStr
+                    .Series(loop1).LegendText = legendStr
                     .Series(loop1).ChartType = DataVisualization.Charting.SeriesChartType.Line
                     .Series(loop1).BorderWidth = 3
 
@@ -181,19 +181,19 @@ Partial Public Class FormMain
         dataTableH = New DataTable
         dataTableD = New DataTable
 
-        Dim WhereStr As String = ""
-        Dim orderStr As String
+        Dim orderByStr As String = ""
+        Dim legendStr As String
 
         Try
             With mEvent.RaceIdentify
                 Select Case mEvent.CurrentRaceType
 
                     Case CRaceClass.RaceType.BestLap                ' BestLapレース
-                        WhereStr = " h.best_lap, "
+                        orderByStr = " h.best_lap, "
                     Case CRaceClass.RaceType.CBest3Lap              ' Cont.BestLapレース
-                        WhereStr = " h.cont_best_lap, "
+                        orderByStr = " h.cont_best_lap, "
                     Case CRaceClass.RaceType.LapAndTime             ' ラップ＆タイムレース
-                        WhereStr = " (h.laps + h.lap_adjust) desc, (h.session_time + h.time_adjust), "
+                        orderByStr = " (h.laps + h.lap_adjust) desc, (h.session_time + h.time_adjust), "
                     Case Else
                 End Select
 
@@ -212,7 +212,7 @@ Partial Public Class FormMain
                               + " and h.round_cd = @round_cd" _
                               + " and h.round_num = @round_num" _
                               + " and h.heat = @heat" _
-                              + " order by " + WhereStr + "cn.car_no"
+                              + " order by " + orderByStr + "cn.car_no"
 
                 daH = New SQLite.SQLiteDataAdapter(myStr, mDecoder.DBConnectionLap)
                 daH.SelectCommand.Parameters.AddWithValue("@event_id", mEvent.EventID)
@@ -247,19 +247,19 @@ Partial Public Class FormMain
                     .Series.Add(loop1)
                     .Series(loop1).ChartType = DataVisualization.Charting.SeriesChartType.Point
 
-                    orderStr = ""
+                    legendStr = ""
                     If Not (dataTableH.Rows(loop1)("CarNo") Is System.DBNull.Value) Then
-                        orderStr = "#" + dataTableH.Rows(loop1)("CarNo").ToString() + " "
+                        legendStr = "#" + dataTableH.Rows(loop1)("CarNo").ToString() + " "
                     End If
                     If dataTableH.Rows(loop1)("Driver") Is System.DBNull.Value Then
-                        orderStr = orderStr + dataTableH.Rows(loop1)("TPNum").ToString()
+                        legendStr = legendStr + dataTableH.Rows(loop1)("TPNum").ToString()
                     ElseIf dataTableH.Rows(loop1)("Driver") = "" Then
-                        orderStr = orderStr + dataTableH.Rows(loop1)("TPNum").ToString()
+                        legendStr = legendStr + dataTableH.Rows(loop1)("TPNum").ToString()
                     Else
-                        orderStr = orderStr + dataTableH.Rows(loop1)("Driver").ToString()
+                        legendStr = legendStr + dataTableH.Rows(loop1)("Driver").ToString()
                     End If
 
-                    .Series(loop1).LegendText = orderStr
+                    .Series(loop1).LegendText = legendStr
                     .Series(loop1).ChartType = DataVisualization.Charting.SeriesChartType.Line
                     .Series(loop1).BorderWidth = 5
 
@@ -491,14 +491,13 @@ Partial Public Class FormMain
     ''' </summary>
     Private Sub PrintPagePoint(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         ' 印刷範囲を取得
+        Dim roundCnt As Integer
         Dim vRoundCnt As Integer
-        Dim vCnt As Integer
         Dim posy1 As Integer
 
-        ' Here vRoundCnt is the rounds held (ComboBoxPointRound) and vCnt is the effective count.
-        ' This is the reverse of the intVRoundCnt naming in ButtonPointSummary_Click.
-        vRoundCnt = ComboBoxPointRound.SelectedIndex + 1
-        vCnt = ComboBoxPointRoundEffective.SelectedIndex + 1
+        ' Here roundCnt is the rounds held (ComboBoxPointRound) and vRoundCnt is the effective count.
+        roundCnt = ComboBoxPointRound.SelectedIndex + 1
+        vRoundCnt = ComboBoxPointRoundEffective.SelectedIndex + 1
 
         ' 描画位置とサイズの設定
         Dim tmpStr As String
@@ -547,7 +546,7 @@ Partial Public Class FormMain
         ' This is one column width for the total plus each round, taken from the absolute right
         ' margin minus 400. For example, a right margin of 800 with 5 rounds gives Truncate(400 /
         ' 6) = 66.
-        posOfPointWidth = Math.Truncate((printRight - 300 - posOfTotalWidth) / (vRoundCnt + 1))
+        posOfPointWidth = Math.Truncate((printRight - 300 - posOfTotalWidth) / (roundCnt + 1))
 
         ' タイトル行
         lineHeightAfterHeader = hei1 + PrintFontM.Height + PrintFontHL.Height + 3
@@ -557,9 +556,9 @@ Partial Public Class FormMain
                             printLeft + 25, lineHeightAfterHeader, sf)
         e.Graphics.DrawString("DRIVER", PrintFontM, Brushes.Black,
                             printLeft + 113, lineHeightAfterHeader, sf)
-        e.Graphics.DrawString("T-" + vCnt.ToString(), PrintFontM, Brushes.Black,
+        e.Graphics.DrawString("T-" + vRoundCnt.ToString(), PrintFontM, Brushes.Black,
                             printLeft + 175 + posOfPointWidth * (0.5), lineHeightAfterHeader, sf)
-        For loop1 = 0 To vRoundCnt - 1
+        For loop1 = 0 To roundCnt - 1
             e.Graphics.DrawString("R-" + (loop1 + 1).ToString(), PrintFontM, Brushes.Black,
                             printLeft + 175 + posOfPointWidth * (loop1 + 1.5), lineHeightAfterHeader, sf)
         Next
@@ -594,13 +593,13 @@ Partial Public Class FormMain
 
             e.Graphics.DrawString(tmpDataRow("Name").ToString(), PrintFontL, Brushes.Black,
                                 printLeft + 113, posy1, sf)
-            e.Graphics.DrawString(tmpDataRow("Total" + vCnt.ToString()).ToString(), PrintFontL, Brushes.Black,
+            e.Graphics.DrawString(tmpDataRow("Total" + vRoundCnt.ToString()).ToString(), PrintFontL, Brushes.Black,
                                 printLeft + 175 + posOfPointWidth * (0.5), posy1, sf)
-            For loop2 = 0 To vRoundCnt - 1
+            For loop2 = 0 To roundCnt - 1
                 tmpStr = tmpDataRow("Point" + (loop2 + 1).ToString()).ToString()
-                ' A cell is shaded grey when valid_point is 0 or above vCnt. Only values 1 to vCnt
+                ' A cell is shaded grey when valid_point is 0 or above vRoundCnt. Only values 1 to vRoundCnt
                 ' stay white.
-                If tmpDataRow("valid_point" + (loop2 + 1).ToString()) > vCnt _
+                If tmpDataRow("valid_point" + (loop2 + 1).ToString()) > vRoundCnt _
                 Or tmpDataRow("valid_point" + (loop2 + 1).ToString()) = 0 Then
                     ' The box starts lineHeightPerDriver − PrintFontL.Height pixels above the text
                     ' and is one row tall. With a 16 px font and an 18 px row it starts 2 px above
@@ -634,8 +633,8 @@ Partial Public Class FormMain
         e.Graphics.DrawLine(System.Drawing.Pens.Black, printRight, lineHeightAfterHeader, printRight, posy1 + PrintFontL.Height)
         e.Graphics.DrawLine(System.Drawing.Pens.Black, printLeft + 50, lineHeightAfterHeader, printLeft + 50, posy1 + PrintFontL.Height)
         e.Graphics.DrawLine(System.Drawing.Pens.Black, printLeft + 175, lineHeightAfterHeader, printLeft + 175, posy1 + PrintFontL.Height)
-        ' This draws vRoundCnt + 1 dividers: one after the total and one after each round.
-        For loop2 = 0 To vRoundCnt
+        ' This draws roundCnt + 1 dividers: one after the total and one after each round.
+        For loop2 = 0 To roundCnt
             e.Graphics.DrawLine(System.Drawing.Pens.Black, printLeft + 175 + posOfPointWidth * (loop2 + 1), lineHeightAfterHeader, printLeft + 175 + posOfPointWidth * (loop2 + 1), posy1 + PrintFontL.Height)
         Next
 

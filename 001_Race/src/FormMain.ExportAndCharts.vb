@@ -183,7 +183,7 @@ Partial Public Class FormMain
 
         Try
             Dim lapTime As String
-            Dim rowText, text1 As String
+            Dim rowText, driverName As String
             Dim lapType As String
             Dim tmpTime As Double
 
@@ -214,16 +214,16 @@ Partial Public Class FormMain
                 End If
 
                 ' Falls back to the transponder number when the driver has no name.
-                text1 = dataTableBestResult.Rows(ii)("driver_name").ToString
-                If text1 = "" Then
-                    text1 = dataTableBestResult.Rows(ii)("tp_no").ToString
+                driverName = dataTableBestResult.Rows(ii)("driver_name").ToString
+                If driverName = "" Then
+                    driverName = dataTableBestResult.Rows(ii)("tp_no").ToString
                 End If
 
                 ' Formats seconds as m:ss.fff, e.g. 125.4 becomes 2:05.400. The ".000" format
                 ' gives the fraction without a leading zero. P numbers follow row order, so
                 ' dataTableBestResult must already be in rank order.
                 rowText &= "P" & (ii + 1).ToString & vbTab & _
-                    text1 & vbTab & _
+                    driverName & vbTab & _
                     dataTableBestResult.Rows(ii)("driver_team").ToString & vbTab & _
                     dataTableBestResult.Rows(ii)("best_time_laps").ToString & vbTab & _
                     Fix(Fix(tmpTime) / 60).ToString & ":" & _

@@ -9,7 +9,7 @@ Partial Public Class FormMain
         Static nPage As Integer = 0
         Dim nRow As Integer
         Static nRow2 As Integer = 0
-        Static isAdjust As Integer = 1
+        Static resumeLap As Integer = 1
 
         'ページイメージの幅と高さ
         Dim leftMargin As Single = e.MarginBounds.Left
@@ -32,8 +32,8 @@ Partial Public Class FormMain
         nPage = nPage + 1
 
         '決勝種別
-        Dim strHeat = TextBoxRaceType.Text
-        Select Case strHeat
+        Dim strRaceType = TextBoxRaceType.Text
+        Select Case strRaceType
             Case "Best Lap"
                 '固定
             Case "Cont3"
@@ -55,7 +55,7 @@ Partial Public Class FormMain
         Dim headerH As Integer = sheetTitleH + fontSub.Height + fontTitle.Height + 3
         e.Graphics.DrawLine(Pens.Black, leftMargin, headerH, rightMargin, headerH)
         '決勝種別表示
-        e.Graphics.DrawString(strHeat, fontSub, Brushes.Black, rightMargin, headerH - fontSub.Height, sf)
+        e.Graphics.DrawString(strRaceType, fontSub, Brushes.Black, rightMargin, headerH - fontSub.Height, sf)
 
         '下部に罫線を入れる
         e.Graphics.DrawLine(Pens.Black, leftMargin, bottomMargin - fontLap.Height, rightMargin, bottomMargin - fontLap.Height)
@@ -76,7 +76,7 @@ Partial Public Class FormMain
 
         ' Every page repeats the header and full ranking table. Only the lap grid continues from
         ' page to page.
-        Select Case strHeat
+        Select Case strRaceType
             Case "Best Lap"
                 e.Graphics.DrawString("Best Lap", fontSub, Brushes.Black, rightMargin - 192, nRow, sf)
                 e.Graphics.DrawString("Diff", fontSub, Brushes.Black, rightMargin - 128, nRow, sf)
@@ -112,7 +112,7 @@ Partial Public Class FormMain
                     e.Graphics.DrawString((dataTableMain.Rows(i)("Laps").ToString), fontLap, Brushes.Black, rightMargin - 352, nRowM + i * fontLap.Height, sf)
                     e.Graphics.DrawString(dataTableMain.Rows(i)("Race Time").ToString, fontLap, Brushes.Black, rightMargin - 256, nRowM + i * fontLap.Height, sf)
             End Select
-            Select Case strHeat
+            Select Case strRaceType
                 Case "Best Lap"
                     If Not IsDBNull(dataTableMain.Rows(i)("Best Lap")) Then
                         e.Graphics.DrawString(CDbl(dataTableMain.Rows(i)("Best Lap")).ToString("0.000"), fontLap, Brushes.Black, rightMargin - 192, nRowM + i * fontLap.Height, sf)
@@ -154,30 +154,30 @@ Partial Public Class FormMain
         Dim wk As Integer = 0
         Dim wk2 As Integer = 0
         Dim unitX As Integer = 80
-        Dim plminus As String = ""
+        Dim bestMark As String = ""
         Dim UnitY As Integer = 10
-        Dim LapY As Integer
+        Dim adjustValue As Integer
         Dim isAveLap As Integer = 0
         ' Counts the fontPrint rows between the grid top and the footer rule, less 2. For example,
         ' 500 units left at a height of 16 gives 31 - 2 = 29 rows.
         Dim endYlimit As Integer = Math.Truncate((bottomMargin - fontLap.Height - nRow) / fontPrint.Height) - 2
         Dim lapstr As String
         Dim dtmain_lap As DataTable = New DataTable
-        Dim laptime As Integer = 0
+        Dim maxLaps As Integer = 0
 
 
         For k As Integer = 0 To dataTableMain.Rows.Count - 1
             ' Cars with null laps are left out of the maximum.
             If (IsDBNull(dataTableMain.Rows(k)("laps")) = False) Then
-                If (laptime < CInt(dataTableMain.Rows(k)("laps"))) Then
-                    laptime = dataTableMain.Rows(k)("laps")
+                If (maxLaps < CInt(dataTableMain.Rows(k)("laps"))) Then
+                    maxLaps = dataTableMain.Rows(k)("laps")
                 End If
             End If
         Next
-        ' laptime holds the highest lap count, not a time. With at most 10 cars whose laps all fit
+        ' maxLaps holds the highest lap count. With at most 10 cars whose laps all fit
         ' one column, the grid uses 64-wide columns without lap numbers. Otherwise it uses 8
         ' columns of 80 with lap numbers.
-        If dataTableMain.Rows.Count <= UnitY And laptime < (endYlimit - 2) Then
+        If dataTableMain.Rows.Count <= UnitY And maxLaps < (endYlimit - 2) Then
             isAveLap = 1
             unitX = 64
         Else
@@ -188,7 +188,7 @@ Partial Public Class FormMain
         For i = nRow2 To dataTableMain.Rows.Count - 1
             ' In the compact layout each car after the first starts its own column. Otherwise laps
             ' run on through the column and wrap to the next one when endYlimit rows are used.
-            If i > 0 And dataTableMain.Rows.Count <= UnitY And laptime < (endYlimit - 2) Then
+            If i > 0 And dataTableMain.Rows.Count <= UnitY And maxLaps < (endYlimit - 2) Then
                 wk = 0
                 wk2 = wk2 + 1
             End If
@@ -201,7 +201,7 @@ Partial Public Class FormMain
             ' car from its label and first lap.
             If wk2 > UnitY - 1 Then
                 nRow2 = i
-                isAdjust = 1
+                resumeLap = 1
                 e.HasMorePages = True
                 Exit Sub
             End If
@@ -225,8 +225,8 @@ Partial Public Class FormMain
             da.Dispose()
 
             ' Lap index 0 of session_d is never printed, and j is taken as the lap number. A car
-            ' split across pages resumes at the saved isAdjust instead of 1.
-            For j As Integer = isAdjust To dtmain_lap.Rows.Count - 1
+            ' split across pages resumes at the saved resumeLap instead of 1.
+            For j As Integer = resumeLap To dtmain_lap.Rows.Count - 1
                 wk = wk + 1
                 If wk > endYlimit Then
                     wk = 0
@@ -236,26 +236,26 @@ Partial Public Class FormMain
                 ' and continues at lap j.
                 If wk2 > UnitY - 1 Then
                     nRow2 = i
-                    isAdjust = j
+                    resumeLap = j
                     e.HasMorePages = True
                     Exit Sub
                 End If
-                Select Case strHeat
+                Select Case strRaceType
                     Case "Best Lap", "LAP + RaceTime"
                         ' best_lap_at is compared with the row index j, so it must count laps the
                         ' same way as the session_d rows ordered by lap.
                         If j = dataTableMain.Rows(i)("best_lap_at") Then
-                            plminus = "*"
+                            bestMark = "*"
                         Else
-                            plminus = ""
+                            bestMark = ""
                         End If
                     Case "Cont. 3Lap Best"
                         ' Marks the three consecutive laps starting at cont_best_lap_at. For
                         ' example, 5 marks laps 5, 6 and 7.
                         If dataTableMain.Rows(i)("cont_best_lap_at") <= j And j <= dataTableMain.Rows(i)("cont_best_lap_at") + 2 Then
-                            plminus = "*"
+                            bestMark = "*"
                         Else
-                            plminus = ""
+                            bestMark = ""
                         End If
                 End Select
                 Dim lapstr_h As String
@@ -266,7 +266,7 @@ Partial Public Class FormMain
                 Else
                     lapstr_h = CDbl(dtmain_lap.Rows(j)("lap_time") / 1000).ToString("0.000").PadLeft(6)
                 End If
-                lapstr = lapstr_h + plminus
+                lapstr = lapstr_h + bestMark
                 ' Laps with a nonzero error_flg are still listed, but struck through.
                 Select Case dtmain_lap.Rows(j)("error_flg")
                     Case 0
@@ -281,30 +281,30 @@ Partial Public Class FormMain
             If Not IsDBNull(dataTableMain.Rows(i)("lap_adjust")) Then
                 If Not dataTableMain.Rows(i)("lap_adjust") = 0 Then
                     wk = wk + 1
-                    isAdjust = 1
-                    LapY = dataTableMain.Rows(i)("lap_adjust")
+                    resumeLap = 1
+                    adjustValue = dataTableMain.Rows(i)("lap_adjust")
                     ' Zero adjustments are skipped. 2 prints as "(LAP+2)" and -1 as "(LAP-1)".
-                    e.Graphics.DrawString("(LAP" & LapY.ToString("+0;-0") & ")", fontPrint, Brushes.Black, startX + wk2 * unitX, nRow + wk * fontPrint.Height)
+                    e.Graphics.DrawString("(LAP" & adjustValue.ToString("+0;-0") & ")", fontPrint, Brushes.Black, startX + wk2 * unitX, nRow + wk * fontPrint.Height)
                 End If
             End If
             If Not IsDBNull(dataTableMain.Rows(i)("time_adjust")) Then
                 If Not dataTableMain.Rows(i)("time_adjust") = 0 Then
                     wk = wk + 1
-                    isAdjust = 1
-                    LapY = dataTableMain.Rows(i)("time_adjust")
-                    e.Graphics.DrawString("(" & LapY.ToString("+0;-0") & "sec)", fontPrint, Brushes.Black, startX + wk2 * unitX, nRow + wk * fontPrint.Height)
+                    resumeLap = 1
+                    adjustValue = dataTableMain.Rows(i)("time_adjust")
+                    e.Graphics.DrawString("(" & adjustValue.ToString("+0;-0") & "sec)", fontPrint, Brushes.Black, startX + wk2 * unitX, nRow + wk * fontPrint.Height)
                 End If
             End If
             ' Leaves a blank row before the next car.
             wk = wk + 1
-            isAdjust = 1
+            resumeLap = 1
         Next
 
         ''次に印刷すべきデータがあるか確認
         e.HasMorePages = False
         nPage = 0
         nRow2 = 0
-        isAdjust = 1
+        resumeLap = 1
     End Sub
 
     Private Sub ButtonPraintMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPrintMain.Click

@@ -250,16 +250,16 @@ Partial Public Class FormMain
         ' still pumped, so a second End click or other call would otherwise run a second shutdown.
         ' It must be reset on both the No path and after the end sequence, or RaceEnd never runs
         ' again.
-        Static Old As Boolean
+        Static inRaceEnd As Boolean
 
-        If Old Then Exit Sub
-        Old = True
+        If inRaceEnd Then Exit Sub
+        inRaceEnd = True
 
 
         If MessageBox.Show("レース計測を終了してもいいですか？",
                            "確認", MessageBoxButtons.YesNo,
                            MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
-            Old = False
+            inRaceEnd = False
             Exit Sub
         End If
 
@@ -278,7 +278,7 @@ Partial Public Class FormMain
 
 
         ' Controls are re-enabled only after the summary and exports finish.
-        Old = False
+        inRaceEnd = False
         ButtonEventSetup.Enabled = True
         ButtonStart.Enabled = True
         ButtonPrintMain.Enabled = True

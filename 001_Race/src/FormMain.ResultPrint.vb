@@ -58,10 +58,10 @@ Partial Public Class FormMain
 
 
             ' The class combo text is expected to hold a colon, and the part after the first colon is
-            ' used as the heading. Text without a colon makes a(1) out of range.
-            Dim a As String() = ComboBoxResultClass.Text.Split(CChar(":"))
+            ' used as the heading. Text without a colon makes classParts(1) out of range.
+            Dim classParts As String() = ComboBoxResultClass.Text.Split(CChar(":"))
 
-            e.Graphics.DrawString(a(1).Trim + "  -  " + ComboBoxResultRound.Text, strHead, System.Drawing.Brushes.Black, leftMargin, yPos + strFont.Height)
+            e.Graphics.DrawString(classParts(1).Trim + "  -  " + ComboBoxResultRound.Text, strHead, System.Drawing.Brushes.Black, leftMargin, yPos + strFont.Height)
             Dim hy As Integer = yPos + strFont.Height + strHead.Height + 3
             e.Graphics.DrawLine(Pens.Black, leftMargin, hy, rightMargin, hy)
 
@@ -258,9 +258,9 @@ Partial Public Class FormMain
             Dim yPos As Integer = CInt(topMargin)
             e.Graphics.DrawString(mEvent.EventName, strFont, Brushes.Black, leftMargin, yPos)
 
-            Dim a As String() = ComboBoxResultTotalClass.Text.Split(CChar(":"))
+            Dim classParts As String() = ComboBoxResultTotalClass.Text.Split(CChar(":"))
 
-            e.Graphics.DrawString(a(1).Trim + "  -  " + ComboBoxResultTotalRound.Text + "  -  Total", strHead, Brushes.Black, leftMargin, yPos + strFont.Height)
+            e.Graphics.DrawString(classParts(1).Trim + "  -  " + ComboBoxResultTotalRound.Text + "  -  Total", strHead, Brushes.Black, leftMargin, yPos + strFont.Height)
             Dim hy As Integer = yPos + strFont.Height + strHead.Height + 3
             e.Graphics.DrawLine(Pens.Black, leftMargin, hy, rightMargin, hy)
 

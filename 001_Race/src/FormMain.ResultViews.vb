@@ -90,7 +90,7 @@ Partial Public Class FormMain
     Private Sub ComboBoxResultTotalClass_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxResultTotalClass.SelectedIndexChanged
         UpdateViewResultTotal()
     End Sub
-    Private Sub s_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxResultTotalRound.SelectedIndexChanged
+    Private Sub ComboBoxResultTotalRound_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxResultTotalRound.SelectedIndexChanged
         UpdateViewResultTotal()
     End Sub
 

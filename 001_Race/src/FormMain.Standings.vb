@@ -24,7 +24,7 @@ Partial Public Class FormMain
             Dim CurrentClassID As String
 
             Dim CurrentHeatName As String
-            Dim CurrentLaps As Integer
+            Dim CurrentRaceTime As Integer
             Dim Pos As Integer
             Dim NewPosBL As Integer
             Dim NewPosA As Integer
@@ -57,7 +57,7 @@ Partial Public Class FormMain
             ' FTime = FLaps*ave_lap. With RaceTime 5 and ave_lap 12000: 5*60/12000*1000 = 25, plus
             ' 1 gives 26 projected laps and FTime 312000, shown as FRunTime "00:05:12.000". SQLite
             ' returns NULL on division by zero, so an ave_lap of 0 leaves FLaps and FRunTime NULL.
-            CurrentLaps = mDecoder.RaceTime
+            CurrentRaceTime = mDecoder.RaceTime
 
 
             '並び順をあらかじめ決めておく
@@ -102,10 +102,10 @@ Partial Public Class FormMain
                       & " cast(h.last_lap as real) /1000 LastLap, cast(h.best_lap as real) /1000 BestLap, cast(h.cont_best_lap as real) /1000 Cont3, " _
                       & "cast(h.ave_lap as real) /1000 AveLap, " _
                       & "case when h.run_flg=1 then 'R' else '' end R, case when h.goal_flg=1 then 'G' else '' end G, cast(" _
-                      & CurrentLaps.ToString _
+                      & CurrentRaceTime.ToString _
                       & "*60/ cast(h.ave_lap as real) *1000+1 as int) FLaps, " _
                       & " cast(cast(" _
-                      & CurrentLaps.ToString _
+                      & CurrentRaceTime.ToString _
                       & "*60/ cast(h.ave_lap as real) *1000+1 as int) * cast(h.ave_lap as real) as int) FTime, " _
                       & "heat, session_id, class_id, event_id, cast(h.lap_adjust as int) lap_adjust, cast(h.time_adjust as int) time_adjust, " _
                       & "best_lap_at, cont_best_lap_at, substr(session_start_time, 12, 2) * 3600 + " _

@@ -45,15 +45,15 @@ Partial Public Class FormMain
 
 
         FormSplash.LabelStat.Text = "load data..."
-        Dim bFlag As Boolean = False
+        Dim bInternetConnected As Boolean = False
 
 
         FormSplash.LabelStat.Text = "Check License..."
         ' The startup colour reflects only this one connectivity check. TimerPostStatus_Tick later
         ' recolours the box from each status post.
-        bFlag = CNetwork.IsInternetConnected()
+        bInternetConnected = CNetwork.IsInternetConnected()
 
-        If bFlag = True Then
+        If bInternetConnected = True Then
             TextBoxNetStatus.BackColor = Color.Green
         Else
             TextBoxNetStatus.BackColor = Color.Red
@@ -198,9 +198,9 @@ Partial Public Class FormMain
     Private Sub PrintVerNameAndTrackName()
         Dim CurrentVerName As String
 
-        Dim oNow As FileVersionInfo
-        oNow = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location)
-        CurrentVerName = oNow.FileVersion
+        Dim versionInfo As FileVersionInfo
+        versionInfo = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location)
+        CurrentVerName = versionInfo.FileVersion
 
         ' Check My Track Name
         If My.Settings.trackName = "My Track Name" Then
