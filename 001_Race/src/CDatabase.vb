@@ -724,14 +724,14 @@ Public Class CDatabase
         ' The cutoff is midnight today minus pMonth months; with 3 it is midnight three months
         ' ago. The start time is compared as text, which orders correctly in yyyy-MM-dd HH:mm:ss
         ' form.
-        Dim instr As DateTime = Microsoft.VisualBasic.Today.AddMonths(-pMonth)
+        Dim cutoffDate As DateTime = Microsoft.VisualBasic.Today.AddMonths(-pMonth)
 
-        Dim strLastAccessDate As String
-        strLastAccessDate = "select * from session_h  where session_start_time <= '" & instr.ToString("yyyy-MM-dd 00:00:00") & "' order by session_id desc"
+        Dim sql As String
+        sql = "select * from session_h  where session_start_time <= '" & cutoffDate.ToString("yyyy-MM-dd 00:00:00") & "' order by session_id desc"
 
         Dim dt = New DataTable()
 
-        Dim adapter = New SQLiteDataAdapter(strLastAccessDate, FormMain.con)
+        Dim adapter = New SQLiteDataAdapter(sql, FormMain.con)
 
         dt.Clear()
         adapter.Fill(dt)

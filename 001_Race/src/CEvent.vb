@@ -432,7 +432,7 @@ Public Class CEvent
                                         ByVal pClassIndex As Integer, _
                                         ByVal pHeatIndex As Integer)
 
-        Dim nSelectRoundNum As Integer
+        Dim nRaceNum As Integer
 
         With _raceIdentify
             .EventID = EventID
@@ -558,20 +558,20 @@ Public Class CEvent
         ' then adds the heat position. Example: classes with CP heat counts 3 and 2, class index
         ' 1, heat index 0 gives 3 + 0 + 1 = 4. This relies on ClassList and CmbClassList having
         ' the same order.
-        nSelectRoundNum = 0
+        nRaceNum = 0
         For i As Integer = 0 To pClassIndex - 1
             Select Case _raceIdentify.RoundCD
                 Case CDecoder.RoundCdType.rcCP
-                    nSelectRoundNum += ClassList(i).CPHeatCount
+                    nRaceNum += ClassList(i).CPHeatCount
                 Case CDecoder.RoundCdType.rcQF
-                    nSelectRoundNum += ClassList(i).QFHeatCount
+                    nRaceNum += ClassList(i).QFHeatCount
                 Case CDecoder.RoundCdType.rcFinal
-                    nSelectRoundNum += ClassList(i).FinalHeatCount
+                    nRaceNum += ClassList(i).FinalHeatCount
             End Select
         Next
-        nSelectRoundNum += pHeatIndex + 1
+        nRaceNum += pHeatIndex + 1
 
-        _currentRaceNum = nSelectRoundNum
+        _currentRaceNum = nRaceNum
 
 
     End Sub

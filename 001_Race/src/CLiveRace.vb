@@ -9,11 +9,11 @@ Public Class CLiveRace
     Private csvBaseDir As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) + "\csv\"
 
     Public Function SendRaceResult(ByVal pEventID As String) As Boolean
-        Dim heatNames As String()
+        Dim classDirs As String()
         Dim resultFiles As String()
         Dim resultBody As String = ""
         Dim dataDir As String = csvBaseDir & pEventID
-        Dim heatName As String
+        Dim classCD As String
         'Send classInfo.txt
         If GetCsvFileToStr(dataDir & "\classInfo.txt", resultBody) Then
             If Not SendResult(sid, pEventID, "0", "classInfo.txt", resultBody) Then
@@ -35,15 +35,15 @@ Public Class CLiveRace
             MsgBox("Upload False")
             Return False
         End If
-        heatNames = IO.Directory.GetDirectories(dataDir, "*", SearchOption.AllDirectories)
-        For m = 0 To heatNames.Count - 1
-            Dim strTemp() As String = heatNames(m).Split("\"c, "/"c)
-            heatName = strTemp(strTemp.Count - 1)
-            resultFiles = IO.Directory.GetFiles(heatNames(m), "*", SearchOption.TopDirectoryOnly)
+        classDirs = IO.Directory.GetDirectories(dataDir, "*", SearchOption.AllDirectories)
+        For m = 0 To classDirs.Count - 1
+            Dim strTemp() As String = classDirs(m).Split("\"c, "/"c)
+            classCD = strTemp(strTemp.Count - 1)
+            resultFiles = IO.Directory.GetFiles(classDirs(m), "*", SearchOption.TopDirectoryOnly)
             For n = 0 To resultFiles.Count - 1
 
                 If GetCsvFileToStr(resultFiles(n), resultBody) Then
-                    If Not SendResult(sid, pEventID, heatName, System.IO.Path.GetFileName(resultFiles(n)), resultBody) Then
+                    If Not SendResult(sid, pEventID, classCD, System.IO.Path.GetFileName(resultFiles(n)), resultBody) Then
                         MsgBox("Upload False")
                         Return False
                     End If

@@ -44,7 +44,7 @@ Public Class CMailSender
         Dim bw As BackgroundWorker = CType(sender, BackgroundWorker)
 
         Dim arg As Integer = CInt(Fix(e.Argument))
-        e.Result = TimeConsumingOperation(bw, arg)
+        e.Result = SendQueuedMails(bw, arg)
         If bw.CancellationPending Then
             e.Cancel = True
         End If
@@ -75,7 +75,7 @@ Public Class CMailSender
 
     End Sub
 
-    Private Function TimeConsumingOperation( _
+    Private Function SendQueuedMails( _
                   ByVal bw As BackgroundWorker, _
                   ByVal sleepPeriod As Integer) As Integer
 
@@ -135,7 +135,7 @@ Public Class CMailSender
 
         Dim url As String = CNetwork.ServerName & "/practice/lap_mail.php"
 
-        Dim SJISenc As System.Text.Encoding = _
+        Dim enc As System.Text.Encoding = _
          System.Text.Encoding.GetEncoding("utf-8")
 
         Dim fromMail As String
@@ -171,7 +171,7 @@ Public Class CMailSender
             "&mail_text=" & WebUtility.UrlEncode(mail_text & LapBody)
 
         Dim myWebClient As New WebClient()
-        myWebClient.Encoding = SJISenc
+        myWebClient.Encoding = enc
         myWebClient.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
         ' 文字列（query-string 形式）を送る
         Dim resHTML As String = ""

@@ -103,9 +103,9 @@ Public Class CPCInfo
 
 
         ' If the value is missing, CStr(Nothing) returns Nothing.
-        Dim openCtxNumProcHKLM As String = CStr(win32.GetValue("ProcessorNameString"))
+        Dim processorName As String = CStr(win32.GetValue("ProcessorNameString"))
         win32.Close()
-        GetCPUName = openCtxNumProcHKLM
+        GetCPUName = processorName
 
     End Function
 

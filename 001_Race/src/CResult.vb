@@ -43,13 +43,13 @@ Public Class CResult
         Dim i As Integer
         Dim j As Integer
         Dim k As Integer
-        Dim c As String
+        Dim currentHeat As String
         Dim orderbyHeat As String
 
         orderbyHeat = ""
         ' For round_cd 2 rows are grouped by heat, heats with a value first, so each heat is
         ' contiguous and the per-heat ranking below can restart whenever the heat value changes.
-        If pRoundCD = 2 Then
+        If pRoundCD = CDecoder.RoundCdType.rcFinal Then
             orderbyHeat = "heat is null asc, heat, "
         End If
         ' "x is null asc" puts rows with a value before rows without one, so entries with no lap
@@ -94,21 +94,21 @@ Public Class CResult
         od.Dispose()
         With Me._dataTableResult
 
-            If pRoundCD = 2 Then
+            If pRoundCD = CDecoder.RoundCdType.rcFinal Then
 
                 i = 0
-                c = ""
+                currentHeat = ""
                 For j = 0 To .Rows.Count - 1
                     If IsDBNull(.Rows(j)("heat")) = False Then
                         'rank per heat
-                        If Not .Rows(j)("heat") = c Then
-                            c = .Rows(j)("heat")
+                        If Not .Rows(j)("heat") = currentHeat Then
+                            currentHeat = .Rows(j)("heat")
                             i = 0
                         End If
                         i = i + 1
                         ' Pos is the heat's last character plus the rank within the heat, e.g.
                         ' heat "Heat B" gives "B1", "B2".
-                        .Rows(j)("Pos") = c.Substring(c.Length - 1) & i.ToString
+                        .Rows(j)("Pos") = currentHeat.Substring(currentHeat.Length - 1) & i.ToString
 
                     Else
                         ' Entries without a heat get no position.
@@ -154,7 +154,7 @@ Public Class CResult
         orderbyHeat = ""
         ' For round_cd 2 rows group by final_heat with no null handling, so in SQLite ascending
         ' order rows without a final_heat come first.
-        If pRoundCD = 2 Then
+        If pRoundCD = CDecoder.RoundCdType.rcFinal Then
             orderbyHeat = "final_heat, "
         End If
 
@@ -373,34 +373,34 @@ Public Class CResult
                           ByVal pRoundCount As Integer, _
                           ByVal pERoundCount As Integer)
 
-        Dim dr As DataTable
+        Dim entryTable As DataTable
         Dim row As Integer
         Dim laps As Integer
         Dim time As Integer
-        Dim data As Integer
+        Dim pointSum As Integer
         Dim i As Integer
         Dim pid As Integer
         Dim p As Integer
 
         Dim o As String
         Dim od As SQLiteDataAdapter
-        Dim dr2 As DataTable
+        Dim sessionTable As DataTable
         Dim list As List(Of PointResult)
         Dim d As Integer
         Dim di As Integer
         Dim dk As Integer
         Dim arr As ArrayList
-        Dim tmp As Integer
+        Dim prevLaps As Integer
         Dim dt As Integer
-        Dim tmp2 As Integer
+        Dim prevTime As Integer
         Dim listPer As List(Of PersonalResult)
         Dim pe As PersonalResult
-        Dim dn As Integer
+        Dim entryIndex As Integer
         Dim dl As Integer
         Dim dm As Integer
 
 
-        dr = New DataTable
+        entryTable = New DataTable
         ' Ordering by id fixes the order of list and of the inserts.
         o = "select * from m_entry where " _
           & " event_id = " & pEventId.ToString _
@@ -408,20 +408,20 @@ Public Class CResult
           & " order by id"
 
         od = New SQLiteDataAdapter(o, Me._connection)
-        dr.Rows.Clear()
-        od.Fill(dr)
+        entryTable.Rows.Clear()
+        od.Fill(entryTable)
         od.Dispose()
 
         list = New List(Of PointResult)
-        For d = 0 To dr.Rows.Count - 1
+        For d = 0 To entryTable.Rows.Count - 1
             list.Add(New PointResult)
             list(d).EventID = pEventId
             list(d).ClassID = pClassId
             list(d).RoundCd = pSrcRoundId
-            list(d).TpN = dr.Rows(d)("tp_no")
+            list(d).TpN = entryTable.Rows(d)("tp_no")
         Next
 
-        dr2 = New DataTable
+        sessionTable = New DataTable
         ' Drivers with no session row in a round keep 0 points, laps and time for it.
         For di = 1 To pRoundCount
             ' This order decides the points: more laps first, then lower time; time_adjust is in
@@ -434,26 +434,26 @@ Public Class CResult
                     & " order by (laps + lap_adjust) desc, (session_time + time_adjust * 1000)"
 
             od = New SQLiteDataAdapter(o, Me._connection)
-            ' dr2 is reused for every round, so its rows are cleared before each fill.
-            dr2.Rows.Clear()
-            od.Fill(dr2)
+            ' sessionTable is reused for every round, so its rows are cleared before each fill.
+            sessionTable.Rows.Clear()
+            od.Fill(sessionTable)
             od.Dispose()
 
             ' Reset per round so ties are only compared within one round.
-            tmp = -1
-            tmp2 = -1
+            prevLaps = -1
+            prevTime = -1
             pid = 0
-            For row = 0 To dr2.Rows.Count - 1
+            For row = 0 To sessionTable.Rows.Count - 1
 
                 ' The place comes from the row index, so a tp_no missing from the entry list still
                 ' uses up a place.
-                dn = FindByTpN(list, dr2.Rows(row)("tp_no"))
-                If dn >= 0 Then 'exist
-                    With dr2.Rows(row)
+                entryIndex = FindByTpN(list, sessionTable.Rows(row)("tp_no"))
+                If entryIndex >= 0 Then 'exist
+                    With sessionTable.Rows(row)
                         laps = .Item("laps") + .Item("lap_adjust")
                         time = .Item("session_time") + .Item("time_adjust") * 1000
                     End With
-                    With list(dn)
+                    With list(entryIndex)
                         .Laps(di) = laps
                         .RaceTime(di) = time
                         ' The winner gets 155, then 154 - row: 2nd 153, 3rd 152, 10th 145.
@@ -464,18 +464,18 @@ Public Class CResult
                                 .Point(di) = 154 - row
                         End Select
 
-                        With dr2.Rows(row)
+                        With sessionTable.Rows(row)
                             ' A row with the same laps and time as the previous scored row gets
                             ' pid added, lifting it to the points of the first in the tie group:
                             ' rows 1 to 3 tied give 153, 152 + 1 and 151 + 2, all 153. A tie with
                             ' the winner gives 153 + 1 = 154.
-                            If tmp = laps And tmp2 = time Then  ' same
+                            If prevLaps = laps And prevTime = time Then  ' same
                                 pid = pid + 1
-                                list(dn).Point(di) = list(dn).Point(di) + pid
+                                list(entryIndex).Point(di) = list(entryIndex).Point(di) + pid
                             Else
                                 pid = 0
-                                tmp = laps
-                                tmp2 = time
+                                prevLaps = laps
+                                prevTime = time
                             End If
 
                         End With
@@ -496,10 +496,10 @@ Public Class CResult
             Next
             arr.Sort()
 
-            data = 0
+            pointSum = 0
             For pid = 1 To pERoundCount
-                data = data + arr(pRoundCount - pid)
-                list(i).TotalPoint(pid) = data
+                pointSum = pointSum + arr(pRoundCount - pid)
+                list(i).TotalPoint(pid) = pointSum
             Next
         Next
 

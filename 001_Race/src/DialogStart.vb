@@ -66,16 +66,16 @@ Public Class DialogStart
                 & roundNum.ToString & " and c.heat = @heat order by c.car_no"
         Else
             ' 非表示 BestLap
-            Dim raceType As String = ""
+            Dim sortPrefix As String = ""
             ' This is the sort prefix for the previous-round order. For other race types it stays
             ' empty and the order is by CarNo alone.
             Select Case FormMain.mEvent.CurrentRaceType
                 Case CRaceClass.RaceType.BestLap
-                    raceType = "best_lap, "
+                    sortPrefix = "best_lap, "
                 Case CRaceClass.RaceType.CBest3Lap
-                    raceType = "cont_best_lap, "
+                    sortPrefix = "cont_best_lap, "
                 Case CRaceClass.RaceType.LapAndTime
-                    raceType = "laps desc, session_time, "
+                    sortPrefix = "laps desc, session_time, "
             End Select
 
             ' Drivers with no result in round_num - 1 get best_lap 99999 and laps 0, so they sort
@@ -97,7 +97,7 @@ Public Class DialogStart
                 & roundNum.ToString & " and c.heat = @heat " _
                 & ") m left join (select tp_no, class_id, best_lap, cont_best_lap, (laps + lap_adjust) laps, (session_time + (time_adjust * 1000)) session_time from session_h where event_id = " & eventId _
                 & " and class_id = " & classId & " and round_cd = " & roundCd & " and round_num = " & (roundNum - 1).ToString _
-                & " ) h on h.tp_no = m.tp_no and h.class_id = m.class_id ) order by " & raceType & " CarNo"
+                & " ) h on h.tp_no = m.tp_no and h.class_id = m.class_id ) order by " & sortPrefix & " CarNo"
         End If
 
         adapter = New System.Data.SQLite.SQLiteDataAdapter(sql, FormMain.con)
@@ -300,15 +300,15 @@ Public Class DialogStart
         Dim entryTable As DataTable
 
         entryTable = New DataTable
-        Dim round_cd As String = ""
+        Dim heatColumn As String = ""
         ' The heat column read depends on the round type: cp_heat, qf_heat or final_heat.
         Select Case _raceIdent.RoundCD
             Case CDecoder.RoundCdType.rcCP
-                round_cd = "cp_heat"
+                heatColumn = "cp_heat"
             Case CDecoder.RoundCdType.rcQF
-                round_cd = "qf_heat"
+                heatColumn = "qf_heat"
             Case CDecoder.RoundCdType.rcFinal
-                round_cd = "final_heat"
+                heatColumn = "final_heat"
         End Select
 
         strSql = "select * from m_entry e " _
@@ -323,8 +323,8 @@ Public Class DialogStart
         ' Zero rows or duplicate rows both give Nothing.
         If entryTable.Rows.Count = 1 Then
             GetEntryInfo.driverName = entryTable.Rows(0)("driver_name")
-            If Not IsDBNull(entryTable.Rows(0)(round_cd)) Then
-                GetEntryInfo.heatName = entryTable.Rows(0)(round_cd)
+            If Not IsDBNull(entryTable.Rows(0)(heatColumn)) Then
+                GetEntryInfo.heatName = entryTable.Rows(0)(heatColumn)
             Else
                 GetEntryInfo.heatName = ""
             End If

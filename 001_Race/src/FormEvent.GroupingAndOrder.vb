@@ -94,9 +94,9 @@ Partial Public Class FormEvent
                 ' Filling starts at the highest heat number, so the front of the order lands in
                 ' the last heat. With 17 entries, the first 6 go to Heat 3, the next 6 to Heat 2
                 ' and the last 5 to Heat 1.
-                For iHeatII As Integer = 0 To lEntryTable.Rows.Count - 1
+                For iEntry As Integer = 0 To lEntryTable.Rows.Count - 1
                     lCom = FormMain.con.CreateCommand
-                    lCom.CommandText = "update m_entry set qf_heat = 'Heat " & lHeatNum.ToString & "', qf_car_no=" & lEntryNum.ToString & " where id='" & lEntryTable.Rows(iHeatII).Item("id").ToString & "'"
+                    lCom.CommandText = "update m_entry set qf_heat = 'Heat " & lHeatNum.ToString & "', qf_car_no=" & lEntryNum.ToString & " where id='" & lEntryTable.Rows(iEntry).Item("id").ToString & "'"
                     lCom.ExecuteNonQuery()
                     lCom.Dispose()
                     lEntryNum += 1
@@ -155,9 +155,9 @@ Partial Public Class FormEvent
         'ヒート分配
         Dim lHeatNum As Integer = lHeatCount
         Dim lEntryNum As Integer = 1
-        For iHeatII As Integer = 0 To lEntryTable.Rows.Count - 1
+        For iEntry As Integer = 0 To lEntryTable.Rows.Count - 1
             lCom = FormMain.con.CreateCommand
-            lCom.CommandText = "update m_entry set qf_heat = 'Heat " & lHeatNum.ToString & "', qf_car_no=" & lEntryNum.ToString & " where id='" & lEntryTable.Rows(iHeatII).Item("id").ToString & "'"
+            lCom.CommandText = "update m_entry set qf_heat = 'Heat " & lHeatNum.ToString & "', qf_car_no=" & lEntryNum.ToString & " where id='" & lEntryTable.Rows(iEntry).Item("id").ToString & "'"
             lCom.ExecuteNonQuery()
             lCom.Dispose()
             lEntryNum += 1
@@ -249,9 +249,9 @@ Partial Public Class FormEvent
                 'ヒート分配
                 Dim lHeatNum As Integer = lHeatCount
                 Dim lEntryNum As Integer = 1
-                For iHeatII As Integer = 0 To lEntryTable.Rows.Count - 1
+                For iEntry As Integer = 0 To lEntryTable.Rows.Count - 1
                     lCom = FormMain.con.CreateCommand
-                    lCom.CommandText = "update m_entry set cp_heat = 'Heat " & lHeatNum.ToString & "', cp_car_no=" & lEntryNum.ToString & " where id='" & lEntryTable.Rows(iHeatII).Item("id").ToString & "'"
+                    lCom.CommandText = "update m_entry set cp_heat = 'Heat " & lHeatNum.ToString & "', cp_car_no=" & lEntryNum.ToString & " where id='" & lEntryTable.Rows(iEntry).Item("id").ToString & "'"
                     lCom.ExecuteNonQuery()
                     lCom.Dispose()
                     lEntryNum += 1
@@ -419,7 +419,7 @@ Partial Public Class FormEvent
         Dim lAdapter As SQLiteDataAdapter
         Dim lRand As Random
         Dim iRow As Integer
-        Dim sWStr As String = "id"
+        Dim strSource As String = "id"
 
         Dim strTarget As String = ""
         Select Case pTarget
@@ -440,7 +440,7 @@ Partial Public Class FormEvent
         lRand = New Random
         For iRow = 0 To lTable.Rows.Count - 1
             lCom = FormMain.con.CreateCommand
-            lCom.CommandText = "update m_entry set " & strTarget & " = " & lTable.Rows(iRow).Item(sWStr).ToString & " where id = " & lTable.Rows(iRow).Item("id").ToString
+            lCom.CommandText = "update m_entry set " & strTarget & " = " & lTable.Rows(iRow).Item(strSource).ToString & " where id = " & lTable.Rows(iRow).Item("id").ToString
             lCom.ExecuteNonQuery()
             lCom.Dispose()
         Next

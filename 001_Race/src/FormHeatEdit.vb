@@ -389,19 +389,19 @@ Public Class FormHeatEdit
 
     Private Sub Fix99()
 
-        Dim u As New List(Of Integer)
+        Dim unplacedIdx As New List(Of Integer)
 
         For i As Integer = 0 To DriverList.Count - 1
             ' Heat 99 with car 99 marks an entrant with no grid place. Such entrants get car
             ' numbers 1, 2, 3 and so on in load order. Car 99 is above carNoMax, so the CleanUP
             ' loops would never reach them.
             If (DriverList.Item(i).Heat = 99) And (DriverList.Item(i).CarNo = 99) Then
-                u.Add(i)
+                unplacedIdx.Add(i)
             End If
         Next
 
-        For i As Integer = 0 To u.Count - 1
-            DriverList.Item(u.Item(i)).CarNo = i + 1
+        For i As Integer = 0 To unplacedIdx.Count - 1
+            DriverList.Item(unplacedIdx.Item(i)).CarNo = i + 1
         Next
 
     End Sub
