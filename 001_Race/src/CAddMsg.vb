@@ -43,10 +43,8 @@ Public Class CAddMsg
         Select Case appCode
             Case AppCodeType.Practice
                 uploadUri = CNetwork.ServerName + "/practice/message-ad.php"
-                Exit Select
             Case AppCodeType.Race
                 uploadUri = CNetwork.ServerName + "/race/message-ad.php"
-                Exit Select
             Case Else
         End Select
 
@@ -68,7 +66,7 @@ Public Class CAddMsg
         Catch ex As Exception
             ' Any request failure yields an empty ad. The log line holds only the time and method
             ' name, appended in ASCII.
-            My.Computer.FileSystem.WriteAllText("Exception.log", ([String].Concat(Now.ToString(), " GetADMessage " & vbCrLf)), True, System.Text.Encoding.ASCII)
+            My.Computer.FileSystem.WriteAllText("Exception.log", Now.ToString() & " GetADMessage " & vbCrLf, True, System.Text.Encoding.ASCII)
             webCl.Dispose()
             Return ""
         End Try
@@ -88,10 +86,8 @@ Public Class CAddMsg
         Select Case appCode
             Case AppCodeType.Practice
                 uploadUri = CNetwork.ServerName + "/practice/message-startup.php"
-                Exit Select
             Case AppCodeType.Race
                 uploadUri = CNetwork.ServerName + "/race/message-startup.php"
-                Exit Select
             Case Else
         End Select
 
@@ -110,7 +106,7 @@ Public Class CAddMsg
         Try
             ret = webCl.UploadString(uploadUri, uploadCode)
         Catch ex As Exception
-            My.Computer.FileSystem.WriteAllText("Exception.log", ([String].Concat(Now.ToString(), " GetStartupMessage " & vbCrLf)), True, System.Text.Encoding.ASCII)
+            My.Computer.FileSystem.WriteAllText("Exception.log", Now.ToString() & " GetStartupMessage " & vbCrLf, True, System.Text.Encoding.ASCII)
             webCl.Dispose()
             ' A failed request falls back to the licence text, the same as when offline.
             Return My.Resources.AboutLicenseResM1

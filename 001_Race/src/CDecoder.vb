@@ -579,15 +579,15 @@ Public Class CDecoder
                 End If
 
                 LapData.laps = 0
-                LapData.sessionID = CInt(mDB.GetSeq("session_id"))
+                LapData.sessionID = mDB.GetSeq("session_id")
                 ' 999999 ms marks "no lap yet", so the first valid lap is always smaller.
-                LapData.bestLap = CInt(999999)
+                LapData.bestLap = 999999
                 LapData.bestLapAt = 0
-                LapData.contBestLap = CInt(999999)
+                LapData.contBestLap = 999999
                 LapData.contBestLapAt = 0
-                LapData.contBestLap1 = CInt(999999)
-                LapData.contBestLap2 = CInt(999999)
-                LapData.contBestLap3 = CInt(999999)
+                LapData.contBestLap1 = 999999
+                LapData.contBestLap2 = 999999
+                LapData.contBestLap3 = 999999
                 LapData.errorCnt = 0
                 LapData.goalFlg = 0
                 LapData.runFlg = 1

@@ -9,9 +9,8 @@ Public Class FormConfig
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        Dim aucomports As [String]() = SerialPort.GetPortNames()
         ' The port list is read only once, so ports attached later do not appear.
-        ComboBoxComPort.Items.AddRange(aucomports)
+        ComboBoxComPort.Items.AddRange(SerialPort.GetPortNames())
 
     End Sub
 

@@ -801,9 +801,7 @@ Partial Public Class FormEvent
 
             Dim v As String = .SelectedItem.ToString
             Dim arr() As String = v.Split(CChar(":"))
-            Dim cid As Integer = CInt(arr(0))
-
-            Return cid
+            Return CInt(arr(0))
         End With
     End Function
 

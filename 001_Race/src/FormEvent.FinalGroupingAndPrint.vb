@@ -527,32 +527,32 @@ Partial Public Class FormEvent
 
             'クラスIDから車順へ順位をセットする
             Select Case groupingType
-                Case CType(CRaceClass.GridOrder.Input, CRaceClass.GridOrder)
+                Case CRaceClass.GridOrder.Input
                     '車順を設定
                     SetFinalOrderInput(classid)
 
-                Case CType(CRaceClass.GridOrder.Random, CRaceClass.GridOrder)
+                Case CRaceClass.GridOrder.Random
                     '車順をランダムにセット
                     SetFinalOrderRnd(classid)
 
-                Case CType(CRaceClass.GridOrder.Untouched, CRaceClass.GridOrder)
+                Case CRaceClass.GridOrder.Untouched
                     '何もしない
                     SetFinalOrderUntouched(classid)
 
-                Case CType(CRaceClass.GridOrder.BestLap, CRaceClass.GridOrder)
+                Case CRaceClass.GridOrder.BestLap
                     'ベストラップ順
                     SetFinalOrderBestLap(classid)
 
-                Case CType(CRaceClass.GridOrder.CBest3Lap, CRaceClass.GridOrder)
+                Case CRaceClass.GridOrder.CBest3Lap
                     '連続ベストラップ順
                     SetFinalOrderContBestLap(classid)
 
-                Case CType(CRaceClass.GridOrder.LapAndTime, CRaceClass.GridOrder)
+                Case CRaceClass.GridOrder.LapAndTime
                     '最速タイム順
                     SetFinalOrderBestTime(classid)
 
                 ' Only the point order uses final_point_num.
-                Case CType(CRaceClass.GridOrder.Point, CRaceClass.GridOrder)
+                Case CRaceClass.GridOrder.Point
                     'ポイント順
                     SetFinalOrderPoint(classid, pointNum)
 

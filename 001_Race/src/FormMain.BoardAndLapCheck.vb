@@ -526,8 +526,7 @@ Partial Public Class FormMain
                 Dim mRoundCD As Integer = CInt(.SelectedRows(0).Cells("round_cd").Value)
                 UpdateDataGridViewLapCheckSession()
                 UpdateDataGridViewLapCheckLap()
-                Dim mClassID As Integer = GetClassIDfromComboText(ComboBoxLapCheckClass.SelectedItem)
-                SummarizeResult(mEvent.RaceIdentify.EventID, mClassID, mRoundCD)
+                SummarizeResult(mEvent.RaceIdentify.EventID, GetClassIDfromComboText(ComboBoxLapCheckClass.SelectedItem), mRoundCD)
             End If
         End With
     End Sub
@@ -559,8 +558,7 @@ Partial Public Class FormMain
                 UpdateDataGridViewLapCheckLap()
 
                 ' 結果集計
-                Dim mClassID As Integer = GetClassIDfromComboText(ComboBoxLapCheckClass.SelectedItem)
-                SummarizeResult(mEvent.RaceIdentify.EventID, mClassID, mRoundCD)
+                SummarizeResult(mEvent.RaceIdentify.EventID, GetClassIDfromComboText(ComboBoxLapCheckClass.SelectedItem), mRoundCD)
             End If
         End With
 

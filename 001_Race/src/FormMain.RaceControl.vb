@@ -192,7 +192,7 @@ Partial Public Class FormMain
                     ' Rnd() is in [0,1), so CInt gives a delay of 0 to 1000 ms after the countdown
                     ' before the clock starts and the horn sounds. The start moment therefore
                     ' can't be anticipated. The form does not respond during this Sleep.
-                    Dim randomTime As Integer = CInt(CSng(Rnd()) * 1000)
+                    Dim randomTime As Integer = CInt(Rnd() * 1000)
                     Threading.Thread.Sleep(randomTime)
                     RaceStart()
                     mDecoder.mMTSound.PlayStartHorn3()

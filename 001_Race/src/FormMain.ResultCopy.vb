@@ -84,8 +84,7 @@ Partial Public Class FormMain
 
         ' Heats and car numbers are regrouped only after points ordering, using this class's
         ' maximum heat size.
-        Dim aQFHeatMaxSize As Integer = mEvent.ClassList(classId - 1).QFHeatMaxSize
-        Call FormEvent.GroupingQFUpdateHeatAndCarNo(aQFHeatMaxSize, classId)
+        Call FormEvent.GroupingQFUpdateHeatAndCarNo(mEvent.ClassList(classId - 1).QFHeatMaxSize, classId)
 
 
     End Sub

@@ -298,15 +298,13 @@ Partial Public Class FormMain
 
             ' Each tick empties both queues completely, marquee messages before passings, so a
             ' burst is shown in one tick rather than one item per tick.
-            Dim item As MarqueeData = mDecoder.MarqueeQ.Dequeue
-            AddMarquee(item)
+            AddMarquee(mDecoder.MarqueeQ.Dequeue)
         End While
 
 
         While mDecoder.PassListQ.Count > 0
 
-            Dim item As PassingDataForDisplay = mDecoder.PassListQ.Dequeue
-            PrintPassing(item)
+            PrintPassing(mDecoder.PassListQ.Dequeue)
         End While
 
 
