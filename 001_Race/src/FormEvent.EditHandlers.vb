@@ -45,11 +45,11 @@ Partial Public Class FormEvent
         ' Only 0, 1 and 2 set a column. Any other pTarget leaves col empty, so the update text is
         ' not a valid statement and ExecuteNonQuery throws.
         Select Case pTarget
-            Case 0
+            Case CHeatType.HeatTypeCP
                 col = "cp_order"
-            Case 1
+            Case CHeatType.HeatTypeQF
                 col = "qf_order"
-            Case 2
+            Case CHeatType.HeatTypeFinal
                 col = "final_order"
         End Select
 
@@ -80,11 +80,11 @@ Partial Public Class FormEvent
 
         ' Uses the same round numbering as SetOrderPoint: 0 is CP, 1 is QF, 2 is Final.
         Select Case pTarget
-            Case 0
+            Case CHeatType.HeatTypeCP
                 col = "cp_grid_order"
-            Case 1
+            Case CHeatType.HeatTypeQF
                 col = "qf_grid_order"
-            Case 2
+            Case CHeatType.HeatTypeFinal
                 col = "final_grid_order"
         End Select
 

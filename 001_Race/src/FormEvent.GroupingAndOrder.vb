@@ -273,51 +273,51 @@ Partial Public Class FormEvent
     ''' The wrappers pass the stage as pTarget: 0 = cp_order, 1 = qf_order, 2 = final_order.
     ''' </summary>
     Private Sub SetCPOrderInput(ByVal pClassId As Integer)
-        Call SetOrderInput(0, pClassId)
+        Call SetOrderInput(CHeatType.HeatTypeCP, pClassId)
     End Sub
 
     Private Sub SetQFOrderInput(ByVal pClassId As Integer)
-        Call SetOrderInput(1, pClassId)
+        Call SetOrderInput(CHeatType.HeatTypeQF, pClassId)
     End Sub
 
     Private Sub SetFinalOrderInput(ByVal pClassId As Integer)
-        Call SetOrderInput(2, pClassId)
+        Call SetOrderInput(CHeatType.HeatTypeFinal, pClassId)
     End Sub
 
     Private Sub SetCPOrderUntouched(ByVal pClassId As Integer)
-        Call SetOrderUntouched(0, pClassId)
+        Call SetOrderUntouched(CHeatType.HeatTypeCP, pClassId)
     End Sub
 
     Private Sub SetQFOrderUntouched(ByVal pClassId As Integer)
-        Call SetOrderUntouched(1, pClassId)
+        Call SetOrderUntouched(CHeatType.HeatTypeQF, pClassId)
     End Sub
 
     Private Sub SetFinalOrderUntouched(ByVal pClassId As Integer)
-        Call SetOrderUntouched(2, pClassId)
+        Call SetOrderUntouched(CHeatType.HeatTypeFinal, pClassId)
     End Sub
 
     Private Sub SetCPOrderRnd(ByVal pClassId As Integer)
-        Call SetOrderRnd(0, pClassId)
+        Call SetOrderRnd(CHeatType.HeatTypeCP, pClassId)
     End Sub
 
     Private Sub SetQFOrderRnd(ByVal pClassId As Integer)
-        Call SetOrderRnd(1, pClassId)
+        Call SetOrderRnd(CHeatType.HeatTypeQF, pClassId)
     End Sub
 
     Private Sub SetFinalOrderRnd(ByVal pClassId As Integer)
-        Call SetOrderRnd(2, pClassId)
+        Call SetOrderRnd(CHeatType.HeatTypeFinal, pClassId)
     End Sub
 
     Private Sub SetCPOrderBestLap(ByVal pClassId As Integer)
-        Call SetOrderBestLap(0, pClassId)
+        Call SetOrderBestLap(CHeatType.HeatTypeCP, pClassId)
     End Sub
 
     Private Sub SetQFOrderBestLap(ByVal pClassId As Integer)
-        Call SetOrderBestLap(1, pClassId)
+        Call SetOrderBestLap(CHeatType.HeatTypeQF, pClassId)
     End Sub
 
     Private Sub SetFinalOrderBestLap(ByVal pClassId As Integer)
-        Call SetOrderBestLap(2, pClassId)
+        Call SetOrderBestLap(CHeatType.HeatTypeFinal, pClassId)
     End Sub
 
     ''' <summary>
@@ -325,86 +325,86 @@ Partial Public Class FormEvent
     ''' stage instead of the one before it.
     ''' </summary>
     Private Sub SetCPOrderBestLapRe(ByVal pClassId As Integer)
-        Call SetOrderBestLap(0, pClassId, 0)
+        Call SetOrderBestLap(CHeatType.HeatTypeCP, pClassId, 0)
     End Sub
 
     Private Sub SetQFOrderBestLapRe(ByVal pClassId As Integer)
-        Call SetOrderBestLap(1, pClassId, 0)
+        Call SetOrderBestLap(CHeatType.HeatTypeQF, pClassId, 0)
     End Sub
 
     Private Sub SetFinalOrderBestLapRe(ByVal pClassId As Integer)
-        Call SetOrderBestLap(2, pClassId, 0)
+        Call SetOrderBestLap(CHeatType.HeatTypeFinal, pClassId, 0)
     End Sub
 
     Private Sub SetCPOrderContBestLap(ByVal pClassId As Integer)
-        Call SetOrderContBestLap(0, pClassId)
+        Call SetOrderContBestLap(CHeatType.HeatTypeCP, pClassId)
     End Sub
 
     Private Sub SetQFOrderContBestLap(ByVal pClassId As Integer)
-        Call SetOrderContBestLap(1, pClassId)
+        Call SetOrderContBestLap(CHeatType.HeatTypeQF, pClassId)
     End Sub
 
     Private Sub SetFinalOrderContBestLap(ByVal pClassId As Integer)
-        Call SetOrderContBestLap(2, pClassId)
+        Call SetOrderContBestLap(CHeatType.HeatTypeFinal, pClassId)
     End Sub
 
     Private Sub SetCPOrderContBestLapRe(ByVal pClassId As Integer)
-        Call SetOrderContBestLap(0, pClassId, 0)
+        Call SetOrderContBestLap(CHeatType.HeatTypeCP, pClassId, 0)
     End Sub
 
     Private Sub SetQFOrderContBestLapRe(ByVal pClassId As Integer)
-        Call SetOrderContBestLap(1, pClassId, 0)
+        Call SetOrderContBestLap(CHeatType.HeatTypeQF, pClassId, 0)
     End Sub
 
     Private Sub SetFinalOrderContBestLapRe(ByVal pClassId As Integer)
-        Call SetOrderContBestLap(2, pClassId, 0)
+        Call SetOrderContBestLap(CHeatType.HeatTypeFinal, pClassId, 0)
     End Sub
 
     Private Sub SetCPOrderBestTime(ByVal pClassId As Integer)
-        Call SetOrderBestTime(0, pClassId)
+        Call SetOrderBestTime(CHeatType.HeatTypeCP, pClassId)
     End Sub
 
     Private Sub SetQFOrderBestTime(ByVal pClassId As Integer)
-        Call SetOrderBestTime(1, pClassId)
+        Call SetOrderBestTime(CHeatType.HeatTypeQF, pClassId)
     End Sub
 
     Private Sub SetFinalOrderBestTime(ByVal pClassId As Integer)
-        Call SetOrderBestTime(2, pClassId)
+        Call SetOrderBestTime(CHeatType.HeatTypeFinal, pClassId)
     End Sub
     Private Sub SetCPOrderBestTimeRe(ByVal pClassId As Integer)
-        Call SetOrderBestTime(0, pClassId, 0)
+        Call SetOrderBestTime(CHeatType.HeatTypeCP, pClassId, 0)
     End Sub
 
     Private Sub SetQFOrderBestTimeRe(ByVal pClassId As Integer)
-        Call SetOrderBestTime(1, pClassId, 0)
+        Call SetOrderBestTime(CHeatType.HeatTypeQF, pClassId, 0)
     End Sub
 
     Private Sub SetFinalOrderBestTimeRe(ByVal pClassId As Integer)
-        Call SetOrderBestTime(2, pClassId, 0)
+        Call SetOrderBestTime(CHeatType.HeatTypeFinal, pClassId, 0)
     End Sub
 
     Private Sub SetCPOrderPoint(ByVal pClassId As Integer, ByVal pERound As Integer)
-        Call SetOrderPoint(0, pClassId, pERound)
+        Call SetOrderPoint(CHeatType.HeatTypeCP, pClassId, pERound)
     End Sub
 
     Private Sub SetQfOrderPoint(ByVal pClassId As Integer, ByVal pERound As Integer)
-        Call SetOrderPoint(1, pClassId, pERound)
+        Call SetOrderPoint(CHeatType.HeatTypeQF, pClassId, pERound)
     End Sub
 
     Private Sub SetFinalOrderPoint(ByVal pClassId As Integer, ByVal pERound As Integer)
-        Call SetOrderPoint(2, pClassId, pERound)
+        Call SetOrderPoint(CHeatType.HeatTypeFinal, pClassId, pERound)
     End Sub
 
     Private Sub SetCPOrderPointRe(ByVal pClassId As Integer, ByVal pERound As Integer)
-        Call SetOrderPoint(0, pClassId, pERound, 0)
+        Call SetOrderPoint(CHeatType.HeatTypeCP, pClassId, pERound, 0)
     End Sub
 
     Private Sub SetQfOrderPointRe(ByVal pClassId As Integer, ByVal pERound As Integer)
-        Call SetOrderPoint(1, pClassId, pERound, 0)
+        Call SetOrderPoint(CHeatType.HeatTypeQF, pClassId, pERound, 0)
     End Sub
 
     Private Sub SetFinalOrderPointRe(ByVal pClassId As Integer, ByVal pERound As Integer)
-        Call SetOrderPoint(2, pClassId, pERound, 0)
+        Call SetOrderPoint(CHeatType.HeatTypeFinal, pClassId, pERound, 0)
     End Sub
 
 
@@ -423,11 +423,11 @@ Partial Public Class FormEvent
 
         Dim strTarget As String = ""
         Select Case pTarget
-            Case 0
+            Case CHeatType.HeatTypeCP
                 strTarget = "cp_order"
-            Case 1
+            Case CHeatType.HeatTypeQF
                 strTarget = "qf_order"
-            Case 2
+            Case CHeatType.HeatTypeFinal
                 strTarget = "final_order"
         End Select
 
@@ -460,13 +460,13 @@ Partial Public Class FormEvent
         Dim strSource As String = ""
         Dim strTarget As String = ""
         Select Case pTarget
-            Case 0
+            Case CHeatType.HeatTypeCP
                 strSource = "cp_order"
                 strTarget = "cp_order"
-            Case 1
+            Case CHeatType.HeatTypeQF
                 strSource = "cp_order"
                 strTarget = "qf_order"
-            Case 2
+            Case CHeatType.HeatTypeFinal
                 strSource = "qf_order"
                 strTarget = "final_order"
         End Select
@@ -494,11 +494,11 @@ Partial Public Class FormEvent
     Private Sub SetOrderRnd(ByVal pTarget As Integer, ByVal pClassId As Integer)
         Dim strTarget As String = ""
         Select Case pTarget
-            Case 0
+            Case CHeatType.HeatTypeCP
                 strTarget = "cp_order"
-            Case 1
+            Case CHeatType.HeatTypeQF
                 strTarget = "qf_order"
-            Case 2
+            Case CHeatType.HeatTypeFinal
                 strTarget = "final_order"
         End Select
 
@@ -534,11 +534,11 @@ Partial Public Class FormEvent
 
         Dim strTarget As String = ""
         Select Case pTarget
-            Case 0
+            Case CHeatType.HeatTypeCP
                 strTarget = "cp_order"
-            Case 1
+            Case CHeatType.HeatTypeQF
                 strTarget = "qf_order"
-            Case 2
+            Case CHeatType.HeatTypeFinal
                 strTarget = "final_order"
         End Select
 
@@ -589,11 +589,11 @@ Partial Public Class FormEvent
 
         Dim strTarget As String = ""
         Select Case pTarget
-            Case 0
+            Case CHeatType.HeatTypeCP
                 strTarget = "cp_order"
-            Case 1
+            Case CHeatType.HeatTypeQF
                 strTarget = "qf_order"
-            Case 2
+            Case CHeatType.HeatTypeFinal
                 strTarget = "final_order"
         End Select
 
@@ -637,11 +637,11 @@ Partial Public Class FormEvent
 
         Dim strTarget As String = ""
         Select Case pTarget
-            Case 0
+            Case CHeatType.HeatTypeCP
                 strTarget = "cp_order"
-            Case 1
+            Case CHeatType.HeatTypeQF
                 strTarget = "qf_order"
-            Case 2
+            Case CHeatType.HeatTypeFinal
                 strTarget = "final_order"
         End Select
 
