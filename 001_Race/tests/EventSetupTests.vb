@@ -49,8 +49,8 @@ Public Class EventSetupTests
 
     <Fact>
     Public Sub EventIsAddedEditedCopiedAndDeleted()
-        Dim ev As CEvent = NewEvent("Job3 Cup", New CRaceClass With {.ClassName = "Touring"})
-        ev.EventName = "Job3 Cup day 2"
+        Dim ev As CEvent = NewEvent("Spring Cup", New CRaceClass With {.ClassName = "Touring"})
+        ev.EventName = "Spring Cup day 2"
         ev.QFRaceCount = 3
         ev.Update()
 
@@ -63,7 +63,7 @@ Public Class EventSetupTests
         Dim copyId As Integer = copy.EventID
         copy.FindByID(copyId)
         Assert.NotEqual(ev.EventID, copyId)
-        Assert.Equal("Job3 Cup day 2 copy", copy.EventName)
+        Assert.Equal("Spring Cup day 2 copy", copy.EventName)
         Assert.Equal("Touring", copy.ClassList.Single().ClassName)
 
         copy.Delete()
@@ -74,7 +74,7 @@ Public Class EventSetupTests
 
     <Fact>
     Public Sub ClassSettingsGoThroughTheClassDialogAndBack()
-        Dim ev As CEvent = NewEvent("Job4 Cup")
+        Dim ev As CEvent = NewEvent("Class Cup")
         Race.My.MyProject.Forms.FormMain.mEvent.FindByID(ev.EventID)
         Dim c As New CRaceClass With {.EventId = ev.EventID, .ID = ev.GetMaxClassID + 1}
 
@@ -110,7 +110,7 @@ Public Class EventSetupTests
 
     <Fact>
     Public Sub DriverIsAddedSuggestedRenumberedAndDeleted()
-        Dim ev As CEvent = NewEvent("Job5 Cup", New CRaceClass With {.ClassName = "Touring"}, New CRaceClass With {.ClassName = "Buggy"})
+        Dim ev As CEvent = NewEvent("Driver Cup", New CRaceClass With {.ClassName = "Touring"}, New CRaceClass With {.ClassName = "Buggy"})
         Dim tp As String = (5000000 + ev.EventID).ToString, name As String = "Taro " & ev.EventID
         Dim d As CRaceDriver = NewDriver(ev, 1, tp, name)
         Assert.False(d.ChkTpNumUnused(Con()))   ' DialogEventDriver refuses it again in this class
@@ -150,9 +150,9 @@ Public Class EventSetupTests
 
     <Fact>
     Public Sub ImportReplacesTheClassFromATabSeparatedList()
-        Dim ev As CEvent = NewEvent("Job6 Cup", New CRaceClass With {.ClassName = "Touring"})
+        Dim ev As CEvent = NewEvent("Import Cup", New CRaceClass With {.ClassName = "Touring"})
         NewDriver(ev, 1, "6660000", "Before import")
-        Dim file As String = Path.Combine(Path.GetTempPath(), "list_job6_" & Guid.NewGuid().ToString("N") & ".txt")
+        Dim file As String = Path.Combine(Path.GetTempPath(), "list_import_" & Guid.NewGuid().ToString("N") & ".txt")
         IO.File.WriteAllText(file, "6660001" & vbTab & "Ｊｉｒｏ　Ｓａｔｏ" & vbTab & "ｻﾄｳ" & vbTab & "Ｔｅａｍ　Ｂ" & vbLf &
                                    "6660002" & vbTab & "Goro" & vbTab & "いとう" & vbLf &
                                    "6660003" & vbLf, New Text.UTF8Encoding(False))
@@ -167,10 +167,10 @@ Public Class EventSetupTests
 
     <Fact>
     Public Sub GroupingMakesCpQfAndFinalHeatsOfThisEventOnly()
-        Dim other As CEvent = NewEvent("Job7 other", New CRaceClass With {.ClassName = "Touring"})
+        Dim other As CEvent = NewEvent("Other Cup", New CRaceClass With {.ClassName = "Touring"})
         Dim small As New CRaceClass With {.ClassName = "Touring", .CPHeatMaxSize = 2, .QFHeatMaxSize = 2, .QFGridOrder = CRaceClass.GridOrder.BestLap,
                                           .FinalHeatMaxSizeA = 2, .FinalHeatMaxSize = 2}
-        Dim ev As CEvent = NewEvent("Job7 Cup", small, New CRaceClass With {.ClassName = "Buggy", .FinalHeatMaxSize = 2})
+        Dim ev As CEvent = NewEvent("Grouping Cup", small, New CRaceClass With {.ClassName = "Buggy", .FinalHeatMaxSize = 2})
         For n As Integer = 1 To 5
             NewDriver(ev, 1, "777000" & n, "Driver " & n)
             ' CP results (round 0): the later the entry, the faster its best lap
@@ -203,7 +203,7 @@ Public Class EventSetupTests
 
     <Fact>
     Public Sub DroppedCardTakesItsSlotAndOkSavesHeatsAndCarNumbers()
-        Dim ev As CEvent = NewEvent("Job8 Cup", New CRaceClass With {.ClassName = "Touring"})
+        Dim ev As CEvent = NewEvent("Heat Cup", New CRaceClass With {.ClassName = "Touring"})
         For Each entry In {("8880001", "Heat 1", 1), ("8880002", "Heat 1", 2), ("8880003", "Heat 2", 1)}
             Dim d As New CRaceDriver With {.EventID = ev.EventID, .ClassID = 1, .TpNo = entry.Item1, .DriverName = entry.Item1, .QFHeat = entry.Item2, .QFCarNo = entry.Item3}
             d.Write(Con())
@@ -241,7 +241,7 @@ Public Class EventSetupTests
 
     <Fact>
     Public Sub EntryListGoesOnAsManyPagesAsItNeeds()
-        Dim ev As CEvent = NewEvent("Job9 Cup", New CRaceClass With {.ClassName = "Touring"})
+        Dim ev As CEvent = NewEvent("Entry List Cup", New CRaceClass With {.ClassName = "Touring"})
         For n As Integer = 1 To 120
             NewDriver(ev, 1, (9900000 + n).ToString, "Driver " & n.ToString("000"))
         Next
@@ -250,7 +250,7 @@ Public Class EventSetupTests
 
         ' 54 drivers fill the first column under their heading; the next class heading starts the
         ' second column with its drivers, so the last of its 55 goes onto a second page
-        ev = NewEvent("Job9 Cup 2", New CRaceClass With {.ClassName = "Touring"}, New CRaceClass With {.ClassName = "Buggy"})
+        ev = NewEvent("Entry List Cup 2", New CRaceClass With {.ClassName = "Touring"}, New CRaceClass With {.ClassName = "Buggy"})
         For n As Integer = 1 To 109
             NewDriver(ev, If(n <= 54, 1, 2), (9800000 + n).ToString, "Driver " & n.ToString("000"))
         Next
@@ -259,7 +259,7 @@ Public Class EventSetupTests
 
     <Fact>
     Public Sub ClassTabAndDriverImportDoNothingWithoutASelectedClass()
-        Race.My.MyProject.Forms.FormMain.mEvent.FindByID(NewEvent("Job3 no class").EventID)
+        Race.My.MyProject.Forms.FormMain.mEvent.FindByID(NewEvent("Cup without a class").EventID)
         Dim f As New FormEvent
         Run(f, "ButtonDriverImport_Click", Nothing, EventArgs.Empty)
         ' The class list emptied, as when the first class is deleted
